@@ -23,7 +23,7 @@ Public Class KineticStdData
     <DisplayName("State variable"), Description("Total amount of chemical" & Chr(13) & Chr(10) & "present at time t=0"), Browsable(False)> Property M0 As KineticParameter
 
     Sub New()
-        M0 = New Kinetic.KineticParameter("100", "M0")
+        M0 = New KineticParameter("100", "M0")
         System.Windows.Forms.Application.CurrentCulture = New System.Globalization.CultureInfo("en-US")
     End Sub
     Public Event UsedChange()

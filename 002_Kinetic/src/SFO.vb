@@ -8,7 +8,7 @@ Imports System.Xml.Serialization
 ''' are derived from it and not stored.
 ''' </summary>
 <Description("Single First Order" & Chr(13) & Chr(10) & "M(t)=M0*exp(-k*t)")> Public Class SFO
-    Inherits Kinetic.KineticStdData
+    Inherits KineticStdData
     <Browsable(False)> Property RateConstant As KineticParameter
 
     Sub New()

@@ -20,5 +20,5 @@ Public Class CompartmentXML_Info
     Public Property Comp_Metabolites() As String() = New String(-1) {}
     Public Property MetaboliteFFArray() As MetaboliteFF() = New MetaboliteFF(-1) {}
     Public Property Kinetic As Kinetic.Kinetic = New Kinetic.Kinetic
-    Public Property CompartmentResidueData() As CompartmentResidueData = New CompartmentResidueData
+    Public Property CompartmentResidueData() As ResidueData.CompartmentResidueData = New ResidueData.CompartmentResidueData
 End Class

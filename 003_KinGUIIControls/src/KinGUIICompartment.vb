@@ -308,11 +308,11 @@ Public Class KinGUIICompartment
     End Property
 
 
-    <Browsable(True)> <[ReadOnly](False)> <DisplayName("CompartmentResidueData")> <Description("CompartmentResidueData as CompartmentResidueData")> Property CompartmentResidueData As CompartmentResidueData
+    <Browsable(True)> <[ReadOnly](False)> <DisplayName("CompartmentResidueData")> <Description("CompartmentResidueData as CompartmentResidueData")> Property CompartmentResidueData As ResidueData.CompartmentResidueData
         Get
             Return XML_Info.CompartmentResidueData
         End Get
-        Set(value As CompartmentResidueData)
+        Set(value As ResidueData.CompartmentResidueData)
             XML_Info.CompartmentResidueData = value
         End Set
     End Property

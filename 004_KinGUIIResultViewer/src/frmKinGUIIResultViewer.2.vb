@@ -114,7 +114,7 @@ Partial Public Class frmKinGUIIResultViewer
 
         'Version number check
         If System.Deployment.Application.ApplicationDeployment.IsNetworkDeployed Then
-            VersionNumber = My.Application.Deployment.CurrentVersion.ToString() + " (Network Deployed)"
+            VersionNumber = System.Deployment.Application.ApplicationDeployment.CurrentDeployment.CurrentVersion.ToString() + " (Network Deployed)"
             isNetworkDeployed = True
         Else
             VersionNumber = My.Application.Info.Version.ToString()

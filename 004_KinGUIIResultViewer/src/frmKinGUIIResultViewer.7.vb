@@ -7,7 +7,6 @@ Partial Public Class frmKinGUIIResultViewer
     Inherits System.Windows.Forms.Form
 
 #Region "Global Variables"
-    Public Property OutputFile As String()
 #End Region
 
 #Region "Functions needed by other routines"

@@ -7,11 +7,6 @@ Imports System.Deployment.Application
 Partial Public Class frmKinGUIIResultViewer
     Inherits Form
 
-    Public Property OutputFilename As String
-    Public Property GraphDataFileName As String
-    Public Property OutputFile As String()
-    Public Property GraphDataFile As String()
-
     ''' <summary>
     ''' Loads a script, its .kgo results and its .kgg graph data, then fills MyForm and the
     ''' overview. Every failure shows a message and returns False.

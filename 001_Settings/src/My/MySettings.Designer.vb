@@ -1,0 +1,37 @@
+Option Strict On
+Option Explicit On
+
+Namespace My
+
+    Partial Friend NotInheritable Class MySettings
+        Inherits Global.System.Configuration.ApplicationSettingsBase
+
+        Private Shared defaultInstance As MySettings = CType(Global.System.Configuration.ApplicationSettingsBase.Synchronized(New MySettings()), MySettings)
+
+        Public Shared ReadOnly Property [Default]() As MySettings
+            Get
+                Return defaultInstance
+            End Get
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),
+         Global.System.Configuration.DefaultSettingValueAttribute("")>
+        Public Property myLastTrialPath() As String
+            Get
+                Return CType(Me("myLastTrialPath"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("myLastTrialPath") = value
+            End Set
+        End Property
+    End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.Settings.My.MySettings
+            Get
+                Return Global.Settings.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
