@@ -7,6 +7,18 @@ Imports KinGUIIPlot
 Partial Public Class frmPathWay
     Inherits System.Windows.Forms.Form
 
+    Public Sub New()
+        InitializeComponent()
+        MySettings = New Settings.GeneralSettings
+        MyResidueData = New ResidueData.ResidueData
+        RScripts = New List(Of Kinetic.RScript)
+        Me.Text = "KinGUII v2.1"
+    End Sub
+
+    Private Sub frmPathWay_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        checkPaths()
+    End Sub
+
     ''' <summary>
     ''' Setting working directories etc...
     ''' </summary>

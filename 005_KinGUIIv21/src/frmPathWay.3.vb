@@ -28,7 +28,7 @@ Partial Public Class frmPathWay
     Private Sub tsmiExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiExit.Click
         Me.Close()
     End Sub
-    Private Sub frmPathWay_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmPathWay_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         My.Settings.Save()
     End Sub
     Private Sub tsmiOptimizer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiOptimizer.Click
@@ -318,14 +318,14 @@ Partial Public Class frmPathWay
             If frmViewScript.RScripts.Count <> 0 Then
                 For Each Scr In frmViewScript.RScripts
 
-                    RScript = IO.Path.Combine(frmStart.Main.MySettings.ProjectSettings.TrialPath, Scr.FileName & ".r")
+                    RScript = IO.Path.Combine(frmStart.Main.MySettings.ProjectSettings.TrialPath, Scr.FileName & ".R")
                     If IO.File.Exists(RScript) AndAlso _
                     IO.File.Exists(System.IO.Path.ChangeExtension(RScript, "kgo")) AndAlso _
                     IO.File.Exists(System.IO.Path.ChangeExtension(RScript, "kgg")) Then
                         ' Each script path is quoted and joined with spaces. Scripts missing
                         ' either result file are reported and left out, and an empty list starts
                         ' the viewer with no arguments.
-                        scriptList.Add("""" & IO.Path.Combine(frmStart.Main.MySettings.ProjectSettings.TrialPath, Scr.FileName & ".r") & """")
+                        scriptList.Add("""" & IO.Path.Combine(frmStart.Main.MySettings.ProjectSettings.TrialPath, Scr.FileName & ".R") & """")
                     Else
                         MsgBox("No Results found for " & RScript, MsgBoxStyle.Exclamation)
                     End If

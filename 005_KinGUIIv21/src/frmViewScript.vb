@@ -90,7 +90,7 @@ Public Class frmViewScript
         End Try
 
         '- Get all connected nodes
-        Pathway = From control As KinGUIICompartment In frmStart.Main.Controls.OfType(Of KinGUIICompartment)().Where(Function(control) control.Connected AndAlso control.PathwayPosition <> ePosition.EmptyObj) _
+        Pathway = From control As KinGUIICompartment In frmStart.Main.Controls.OfType(Of KinGUIICompartment)().Where(Function(control) control.Connected AndAlso control.PathwayPosition <> ePosition.EmptyObj AndAlso control.PathwayPosition <> ePosition.Sink) _
                   Order By control.PathwayPosition _
                   Select control
 
@@ -308,8 +308,8 @@ Public Class frmViewScript
             Next
 
             For Each RScript As RScript In RScripts
-                If frmStart.Main.MySettings.ProjectSettings.SwSedSoil = ProjectSettings.eSwSedSoil.Water Then
-                    ' Closes mkinmod.full and try. The non-water branch embeds CrLf, so this list
+                If frmStart.Main.MySettings.ProjectSettings.SwSedSoil = ProjectSettings.eSwSedSoil.Soil Then
+                    ' Closes mkinmod.full and try. The Sw/Sed branch embeds CrLf, so this list
                     ' element holds three file lines.
                     RScript.Lines.Item(RScript.Lines.Count - 1) = RScript.Lines.Last.Replace(")),", "))),silent=TRUE)")
                 Else
