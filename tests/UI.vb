@@ -1,0 +1,70 @@
+Imports System.Threading
+
+''' <summary>
+''' Runs test code on one UI thread with a message loop (the programs' default instances belong
+''' to one thread), answers message boxes and runs code on forms when they open.
+''' </summary>
+Public Module UI
+    Private ReadOnly ready As New ManualResetEvent(False)
+    Private invoker As Control
+    ''' <summary>Texts of the message boxes answered since the last Run.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    ''' <summary>The answer given to the next message boxes.</summary>
+    Public Answer As DialogResult = DialogResult.OK
+    Private ReadOnly openHandlers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+
+    Private Sub startThread()
+        Dim thread As New Thread(Sub()
+                                     invoker = New Control
+                                     Dim handle = invoker.Handle
+                                     Dim timer As New Windows.Forms.Timer With {.Interval = 100}
+                                     AddHandler timer.Tick, AddressOf tick
+                                     timer.Start()
+                                     ready.Set()
+                                     Application.Run()
+                                 End Sub)
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.IsBackground = True
+        thread.Start()
+        ready.WaitOne()
+    End Sub
+
+    ''' <summary>Runs action on the UI thread; its exception fails the test.</summary>
+    Public Sub Run(ByVal action As Action)
+        If invoker Is Nothing Then startThread()
+        Dim failure As Exception = Nothing
+        Messages.Clear()
+        invoker.Invoke(Sub()
+                           Try
+                               action()
+                           Catch ex As Exception
+                               failure = ex
+                           End Try
+                       End Sub)
+        If failure IsNot Nothing Then Throw New Exception("Failed on the UI thread: " & failure.Message & " Messages: " & String.Join(" | ", Messages), failure)
+    End Sub
+
+    ''' <summary>Runs handler once on the next shown form of type T (a modal dialog, say).</summary>
+    Public Sub OnOpen(Of T As Form)(ByVal handler As Action(Of T))
+        openHandlers.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) handler(CType(f, T))))
+    End Sub
+
+    Private Sub tick(ByVal sender As Object, ByVal e As EventArgs)
+        For Each form As Form In Application.OpenForms.Cast(Of Form).ToList
+            If Not form.Visible Then Continue For
+            If form.GetType.Name = "MessageBoxForm" Then
+                Dim text = form.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Messages.Add(If(text Is Nothing, form.Text, CStr(text.GetValue(form))))
+                form.DialogResult = Answer
+                form.Close()
+                Continue For
+            End If
+            Dim found = openHandlers.FindIndex(Function(pair) pair.Key Is form.GetType)
+            If found >= 0 Then
+                Dim handler = openHandlers(found).Value
+                openHandlers.RemoveAt(found)
+                handler(form)
+            End If
+        Next
+    End Sub
+End Module
