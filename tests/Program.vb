@@ -63,3 +63,19 @@ Public Module Program
         Return main
     End Function
 End Module
+
+Public Module RHost
+    ''' <summary>The R installation stand-in of stubs/, as "Path to R".</summary>
+    Public Function Folder() As String
+        Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location), "..", "..", "..", "..", "stubs", "R-host"))
+    End Function
+
+    ''' <summary>Runs the pathway's scripts through Run and returns the trial path.</summary>
+    Public Function RunScripts(ByVal main As frmPathWay) As String
+        KinGUIIv21.My.MySettingsProperty.Settings.myRPath = Folder()
+        main.MySettings.ProjectSettings.TrialPath = NewFolder()
+        main.MySettings.ProjectSettings.TrialName = "Trial1"
+        main.tsmiRun.PerformClick()
+        Return main.MySettings.ProjectSettings.TrialPath
+    End Function
+End Module

@@ -44,7 +44,7 @@ Public Module UI
         If failure IsNot Nothing Then Throw New Exception("Failed on the UI thread: " & failure.Message & " Messages: " & String.Join(" | ", Messages), failure)
     End Sub
 
-    ''' <summary>Runs handler once on the next shown form of type T (a modal dialog, say).</summary>
+    ''' <summary>Runs handler once on the next modal dialog of type T.</summary>
     Public Sub OnOpen(Of T As Form)(ByVal handler As Action(Of T))
         openHandlers.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) handler(CType(f, T))))
     End Sub
@@ -59,7 +59,7 @@ Public Module UI
                 form.Close()
                 Continue For
             End If
-            Dim found = openHandlers.FindIndex(Function(pair) pair.Key Is form.GetType)
+            Dim found = If(form.Modal, openHandlers.FindIndex(Function(pair) pair.Key Is form.GetType), -1)
             If found >= 0 Then
                 Dim handler = openHandlers(found).Value
                 openHandlers.RemoveAt(found)
