@@ -45,7 +45,7 @@ Public Module Program
     End Function
 
     Public Function NewFolder() As String
-        Dim folder = Path.Combine(Path.GetTempPath(), "kinguii-test-" & Guid.NewGuid.ToString("N"))
+        Dim folder = Path.Combine(Path.GetTempPath(), "kinguiitest" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(folder)
         Return folder
     End Function
