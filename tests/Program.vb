@@ -79,3 +79,33 @@ Public Module RHost
         Return main.MySettings.ProjectSettings.TrialPath
     End Function
 End Module
+
+Public Module Grid
+    ''' <summary>
+    ''' Enters value into the grid row labelled label (under parent, when given), as a user does.
+    ''' False when the grid kept the old value.
+    ''' </summary>
+    Public Function Edit(ByVal grid As PropertyGrid, ByVal label As String, ByVal value As Object, Optional ByVal parent As String = Nothing)
+        Dim item = Find(grid, label, parent)
+        Dim errorText As String = Nothing
+        Dim setter = item.GetType.GetMethod("SetValue", {GetType(Object), GetType(String).MakeByRefType})
+        Dim args As Object() = {value, errorText}
+        Return CBool(setter.Invoke(item, args))
+    End Function
+
+    Public Function Find(ByVal grid As PropertyGrid, ByVal label As String, Optional ByVal parent As String = Nothing) As GridItem
+        Dim root = grid.SelectedGridItem
+        Do While root.Parent IsNot Nothing
+            root = root.Parent
+        Loop
+        Return all(root).First(Function(i) i.Label = label AndAlso (parent Is Nothing OrElse i.Parent.Label = parent))
+    End Function
+
+    Private Function all(ByVal item As GridItem) As IEnumerable(Of GridItem)
+        Dim items As New List(Of GridItem) From {item}
+        For Each child As GridItem In item.GridItems
+            items.AddRange(all(child))
+        Next
+        Return items
+    End Function
+End Module

@@ -11,6 +11,9 @@ Public Module UI
     Public ReadOnly Messages As New List(Of String)
     ''' <summary>The answer given to the next message boxes.</summary>
     Public Answer As DialogResult = DialogResult.OK
+    ''' <summary>File names given, in turn, to the next file dialogs.</summary>
+    Public ReadOnly Files As New Queue(Of String)
+    Private handlerFailure As Exception
     Private ReadOnly openHandlers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
 
     Private Sub startThread()
@@ -34,6 +37,8 @@ Public Module UI
         If invoker Is Nothing Then startThread()
         Dim failure As Exception = Nothing
         Messages.Clear()
+        Files.Clear()
+        Answer = DialogResult.OK
         invoker.Invoke(Sub()
                            Try
                                action()
@@ -41,6 +46,9 @@ Public Module UI
                                failure = ex
                            End Try
                        End Sub)
+        If failure Is Nothing Then failure = handlerFailure
+        handlerFailure = Nothing
+        openHandlers.Clear()
         If failure IsNot Nothing Then Throw New Exception("Failed on the UI thread: " & failure.Message & " Messages: " & String.Join(" | ", Messages), failure)
     End Sub
 
@@ -48,6 +56,14 @@ Public Module UI
     Public Sub OnOpen(Of T As Form)(ByVal handler As Action(Of T))
         openHandlers.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) handler(CType(f, T))))
     End Sub
+
+    Private Function field(ByVal target As Object, ByVal name As String) As Object
+        Dim type = target.GetType
+        Do Until type.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) IsNot Nothing
+            type = type.BaseType
+        Loop
+        Return type.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(target)
+    End Function
 
     Private Sub tick(ByVal sender As Object, ByVal e As EventArgs)
         For Each form As Form In Application.OpenForms.Cast(Of Form).ToList
@@ -59,11 +75,24 @@ Public Module UI
                 form.Close()
                 Continue For
             End If
+            If form.GetType.Name = "DialogForm" AndAlso Files.Count > 0 Then
+                Dim dialog = field(form, "owner")
+                If TypeOf dialog Is FileDialog Then
+                    CType(field(dialog, "fileNameComboBox"), ComboBox).Text = Files.Dequeue
+                    CType(field(dialog, "openSaveButton"), Button).PerformClick()
+                    Continue For
+                End If
+            End If
             Dim found = If(form.Modal, openHandlers.FindIndex(Function(pair) pair.Key Is form.GetType), -1)
             If found >= 0 Then
                 Dim handler = openHandlers(found).Value
                 openHandlers.RemoveAt(found)
-                handler(form)
+                Try
+                    handler(form)
+                Catch ex As Exception
+                    handlerFailure = ex
+                    form.Close()
+                End Try
             End If
         Next
     End Sub
