@@ -82,4 +82,117 @@ Public Class PathwayTests
                    Assert.ThrowsAny(Of InvalidOperationException)(Sub() KinGUIIControls.KinGUIIControls.loadKinGUIIControlsFromXML(fresh, file))
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub LoadResidueData_AssignsColumnsOnceAndReportsBadValues()
+        UI.Run(Sub()
+                   Dim main = NewMain()
+                   UI.Files.Enqueue(DataFile("residues.txt"))
+                   UI.OnOpen(Of frmResidueData)(Sub(f)
+                                                    f.dgvColumns.Rows(0).Cells(2).Value = "A0"
+                                                    f.dgvColumns.Rows(1).Cells(2).Value = "B1"
+                                                    f.btnOK.PerformClick()
+                                                End Sub)
+                   main.tsmiLoadResidueData.PerformClick()
+                   Assert.Equal("Parent", Compartment(main, ePosition.A0).CompartmentName)
+                   Assert.Equal({"100.2", "99.8", "81.1", "61.0", "37.4", "13.9", "2.1"}, Compartment(main, ePosition.A0).CompartmentResidueData.ResidueData)
+                   Assert.Equal({"NA", "0", "8.2", "14.1", "18.3", "15.9", "7.6"}, Compartment(main, ePosition.B1).CompartmentResidueData.ResidueData)
+                   Assert.EndsWith("residues.txt", main.tsStatusLabel.Text)
+
+                   main.tsmiLoadResidueData.PerformClick()
+                   Assert.Contains("Please restart KinGUII v2.1 to clean up before reading new data", UI.Messages)
+
+                   Dim bad = Path.Combine(NewFolder(), "bad.txt")
+                   File.WriteAllLines(bad, {"time Parent", "0 100", "7 abc", "14 nan"})
+                   Assert.True(ResidueDialog.loadResidueData(bad))
+                   Assert.Contains(UI.Messages, Function(m) m.StartsWith("Can't parse 'abc'"))
+                   Assert.Equal({"100", "NA"}, ResidueDialog.ResidueData.CompartmentResidueData(0).ResidueData)
+                   Assert.False(ResidueDialog.loadResidueData(Path.Combine(NewFolder(), "missing.txt")))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CompartmentProperties_EditKineticsAndM0()
+        UI.Run(Sub()
+                   Dim main = MainWithPathway()
+                   main.MySettings.ProjectSettings.TrialPath = NewFolder()
+                   main.MySettings.ProjectSettings.TrialName = "Trial1"
+                   UI.OnOpen(Of frmModelProperties)(Sub(f)
+                                                        Assert.True(Grid.Edit(f.pgDetail, "Used", True, "DFOP"))
+                                                        Assert.False(Grid.Edit(f.pgDetail, "Initial value", "-1", "Rate constant 1 (k1)"))
+                                                        f.btnM0.PerformClick()
+                                                        f.Close()
+                                                    End Sub)
+                   Click(Compartment(main, ePosition.A0))
+                   Assert.Contains("Initial value can't be negative : -1", UI.Messages)
+                   Dim kinetic = Compartment(main, ePosition.A0).Kinetic
+                   Assert.Equal({"100", "100", "100", "100"}, {kinetic.SFO.M0.InitialValue, kinetic.DFOP.M0.InitialValue, kinetic.HS.M0.InitialValue, kinetic.FOMC.M0.InitialValue})
+                   Dim view As New frmViewScript
+                   Assert.Contains("type = ""DFOP""", view.rtfDFOP.Text)
+                   Assert.Equal(2, view.RScripts.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ModelMenus_SaveAndLoadThroughFileDialogs()
+        UI.Run(Sub()
+                   Dim main = MainWithPathway()
+                   Dim file = Path.Combine(NewFolder(), "model.xml")
+                   UI.Files.Enqueue(file)
+                   main.tsmiSaveKinGUIIModel.PerformClick()
+                   Assert.Equal("KinGUII model saved as '" & file & "'", main.tsStatusLabel.Text)
+                   Dim fresh = NewMain()
+                   UI.Files.Enqueue(file)
+                   fresh.tsmiLoadKinGUIIModel.PerformClick()
+                   Assert.Equal({"A1", "Sink"}, Compartment(fresh, ePosition.A0).Comp_Metabolites)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Reset_ReopensAnEmptyWindow()
+        UI.Run(Sub()
+                   Dim main = MainWithPathway()
+                   Dim reopened As frmPathWay = Nothing
+                   UI.OnOpen(Of frmPathWay)(Sub(f) f.tsmiReset.PerformClick())
+                   UI.OnOpen(Of frmPathWay)(Sub(f)
+                                                reopened = f
+                                                f.Close()
+                                            End Sub)
+                   Dim start As New frmStart
+                   start.GetType.GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(start, {EventArgs.Empty})
+                   Assert.NotNull(reopened)
+                   Assert.Null(ResidueDialog.ResidueData.CompartmentResidueData)
+                   Assert.Equal("", Compartment(reopened, ePosition.A0).CompartmentName)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AboutAndChangeLog_OpenTheirDialogs()
+        UI.Run(Sub()
+                   Dim main = NewMain()
+                   Dim about As String = Nothing
+                   main.AboutToolStripMenuItem.PerformClick()
+                   Assert.True(KinGUIIv21.My.MyProject.Forms.SplashScreen1.Visible)
+                   KinGUIIv21.My.MyProject.Forms.SplashScreen1.Close()
+                   UI.OnOpen(Of AboutBox1)(Sub(f)
+                                               about = f.Controls(0).Text
+                                               f.Close()
+                                           End Sub)
+                   main.tsmiShowchangelog.PerformClick()
+                   Assert.Contains(vbNewLine & "Version " & Reflection.Assembly.GetEntryAssembly.GetName.Version.ToString, about)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Exit_SavesSettingsAndCloses()
+        UI.Run(Sub()
+                   Dim main = NewMain()
+                   Dim folder = NewFolder()
+                   KinGUIIv21.My.MySettingsProperty.Settings.myWorkingDir = folder
+                   main.tsmiExit.PerformClick()
+                   Assert.True(main.IsDisposed)
+                   KinGUIIv21.My.MySettingsProperty.Settings.Reload()
+                   Assert.Equal(folder, KinGUIIv21.My.MySettingsProperty.Settings.myWorkingDir)
+               End Sub)
+    End Sub
 End Class

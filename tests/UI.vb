@@ -20,9 +20,12 @@ Public Module UI
         Dim thread As New Thread(Sub()
                                      invoker = New Control
                                      Dim handle = invoker.Handle
-                                     Dim timer As New Windows.Forms.Timer With {.Interval = 100}
-                                     AddHandler timer.Tick, AddressOf tick
-                                     timer.Start()
+                                     Dim answers As New Windows.Forms.Timer With {.Interval = 100}
+                                     AddHandler answers.Tick, Sub() tick(True)
+                                     answers.Start()
+                                     Dim opened As New Windows.Forms.Timer With {.Interval = 100}
+                                     AddHandler opened.Tick, Sub() tick(False)
+                                     opened.Start()
                                      ready.Set()
                                      Application.Run()
                                  End Sub)
@@ -65,17 +68,22 @@ Public Module UI
         Return type.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(target)
     End Function
 
-    Private Sub tick(ByVal sender As Object, ByVal e As EventArgs)
+    ''' <summary>
+    ''' answer: message boxes and file dialogs; else the open-handlers, run outside the tick (Mono
+    ''' fires no timer while a tick runs), so that a message box raised in a handler gets its answer.
+    ''' </summary>
+    Private Sub tick(ByVal answer As Boolean)
         For Each form As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not form.Visible Then Continue For
-            If form.GetType.Name = "MessageBoxForm" Then
+            If answer AndAlso form.GetType.Name = "MessageBoxForm" Then
                 Dim text = form.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(text Is Nothing, form.Text, CStr(text.GetValue(form))))
-                form.DialogResult = Answer
-                form.Close()
+                Dim buttons = form.Controls.OfType(Of Button).ToList
+                Dim button = If(buttons.FirstOrDefault(Function(b) b.DialogResult = Answer), buttons.FirstOrDefault)
+                If button Is Nothing Then form.Close() Else button.PerformClick()
                 Continue For
             End If
-            If form.GetType.Name = "DialogForm" AndAlso Files.Count > 0 Then
+            If answer AndAlso form.GetType.Name = "DialogForm" AndAlso Files.Count > 0 Then
                 Dim dialog = field(form, "owner")
                 If TypeOf dialog Is FileDialog Then
                     CType(field(dialog, "fileNameComboBox"), ComboBox).Text = Files.Dequeue
@@ -83,16 +91,18 @@ Public Module UI
                     Continue For
                 End If
             End If
-            Dim found = If(form.Modal, openHandlers.FindIndex(Function(pair) pair.Key Is form.GetType), -1)
+            Dim found = If(Not answer AndAlso form.Modal, openHandlers.FindIndex(Function(pair) pair.Key Is form.GetType), -1)
             If found >= 0 Then
                 Dim handler = openHandlers(found).Value
                 openHandlers.RemoveAt(found)
-                Try
-                    handler(form)
-                Catch ex As Exception
-                    handlerFailure = ex
-                    form.Close()
-                End Try
+                form.BeginInvoke(Sub()
+                                     Try
+                                         handler(form)
+                                     Catch ex As Exception
+                                         handlerFailure = ex
+                                         form.Close()
+                                     End Try
+                                 End Sub)
             End If
         Next
     End Sub
