@@ -58,4 +58,84 @@ Public Class ViewerTests
                    Assert.Contains(Overview.myPaneOverview.CurveList, Function(c) c.IsVisible AndAlso c.Label.Text = " (SFO)M1")
                End Sub)
     End Sub
+
+    Private Shared Function shown(ByVal model As String) As frmKinGUIIResultViewer
+        Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
+        viewer.RFiles.Add(script(model))
+        viewer.startshow()
+        Return viewer
+    End Function
+
+    <Fact>
+    Public Sub ReadOutputFile_ShowsTheChosenScript()
+        UI.Run(Sub()
+                   Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
+                   UI.Files.Enqueue(script("DFOP"))
+                   viewer.tsmiReadOutputFile.PerformClick()
+                   Assert.Equal("Parent DFOP", viewer.dgvSummary.Rows(0).Cells(0).Value)
+                   viewer.tsmiReadOutputFile.PerformClick()
+                   Assert.Contains("Open another instance of the viewer!", UI.Messages)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LayoutPreferencesAppendixAndCopy()
+        UI.Run(Sub()
+                   Dim viewer = shown("SFO")
+                   viewer.FitToolStripMenuItem.PerformClick()
+                   Assert.True(viewer.SplitContainer1.Panel2Collapsed)
+                   Assert.True(viewer.SplitContainer3.Panel2Collapsed)
+                   viewer.ReportToolStripMenuItem.PerformClick()
+                   Assert.False(viewer.SplitContainer1.Panel2Collapsed)
+                   viewer.AllToolStripMenuItem.PerformClick()
+                   Assert.False(viewer.SplitContainer3.Panel2Collapsed)
+
+                   viewer.txtFitTitle.Text = "My fit"
+                   Assert.StartsWith("My fit", viewer.myPaneFit.Title.Text)
+                   viewer.tsmiSaveTitle2pref.PerformClick()
+                   KinGUIIResultViewer.My.MySettingsProperty.Settings.Reload()
+                   Assert.Equal("My fit", KinGUIIResultViewer.My.MySettingsProperty.Settings.FitTitle)
+
+                   Dim rtf = Path.Combine(NewFolder(), "appendix.rtf")
+                   UI.Files.Enqueue(rtf)
+                   viewer.SaveAppendixToolStripMenuItem.PerformClick()
+                   Assert.StartsWith("{\rtf", File.ReadAllText(rtf))
+                   Assert.Contains("Parent", File.ReadAllText(rtf))
+
+                   viewer.rtfResultStd.GetType.GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(viewer.rtfResultStd, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
+                   Assert.Contains("Copied to clipboard", UI.Messages)
+                   Assert.Equal(viewer.rtfResultStd.Text, Clipboard.GetText)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MCMCResult_ShowsDensityAndCorrelationPictures()
+        UI.Run(Sub()
+                   Dim main = MainWithPathway()
+                   main.MySettings.GeneralOptimizerSettings.UsedOptimizer = Settings.eOptimizer.MCMC
+                   Dim folder = RunScripts(main)
+                   Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
+                   viewer.RFiles.Add(Path.Combine(folder, "Trial1 LM SFO  Parent.R"))
+                   viewer.startshow()
+                   Assert.True(viewer.tsmiMCMCGraphs.Available)
+                   Dim pictures As Integer = 0
+                   UI.OnOpen(Of frmMCMCGraphs)(Sub(f)
+                                                   pictures = f.Controls(0).Controls.OfType(Of PictureBox).Count(Function(p) p.Image IsNot Nothing)
+                                                   f.Close()
+                                               End Sub)
+                   viewer.tsmiMCMCGraphs.PerformClick()
+                   Assert.Equal(2, pictures)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ViewerProgram_StartsWithScriptsOnItsCommandLine()
+        Dim exe = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location), "KinGUIIResultViewer.exe")
+        Dim scriptFile As String = Nothing
+        UI.Run(Sub() scriptFile = script("SFO"))
+        Using viewer = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & scriptFile & """") With {.UseShellExecute = False})
+            Assert.False(viewer.WaitForExit(8000))
+            viewer.Kill()
+        End Using
+    End Sub
 End Class
