@@ -90,11 +90,12 @@ Public Class ViewerTests
                    viewer.AllToolStripMenuItem.PerformClick()
                    Assert.False(viewer.SplitContainer3.Panel2Collapsed)
 
-                   viewer.txtFitTitle.Text = "My fit"
-                   Assert.StartsWith("My fit", viewer.myPaneFit.Title.Text)
+                   Dim title = "Fit " & Guid.NewGuid.ToString("N")
+                   viewer.txtFitTitle.Text = title
+                   Assert.StartsWith(title, viewer.myPaneFit.Title.Text)
                    viewer.tsmiSaveTitle2pref.PerformClick()
                    KinGUIIResultViewer.My.MySettingsProperty.Settings.Reload()
-                   Assert.Equal("My fit", KinGUIIResultViewer.My.MySettingsProperty.Settings.FitTitle)
+                   Assert.Equal(title, KinGUIIResultViewer.My.MySettingsProperty.Settings.FitTitle)
 
                    Dim rtf = Path.Combine(NewFolder(), "appendix.rtf")
                    UI.Files.Enqueue(rtf)
