@@ -33,7 +33,6 @@ Partial Class frmOverview
         'SplitContainer1
         '
         Me.SplitContainer1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.SplitContainer1.SplitterDistance = 500
         Me.SplitContainer1.Panel1.Controls.Add(Me.zedOverview)
         Me.SplitContainer1.Panel2.Controls.Add(Me.TabControl1)
         Me.zedOverview.Dock = System.Windows.Forms.DockStyle.Fill

@@ -22,7 +22,6 @@ Partial Class frmModelProperties
         Me.SplitContainer1.Panel1.Controls.Add(Me.tcKinetics)
         Me.SplitContainer1.Panel2.Controls.Add(Me.pgData)
         Me.SplitContainer1.Panel2.Controls.Add(Me.btnM0)
-        Me.SplitContainer1.SplitterDistance = 420
         Me.tcKinetics.Dock = System.Windows.Forms.DockStyle.Fill
         Me.tcKinetics.TabPages.AddRange(New System.Windows.Forms.TabPage() {Me.tpOverview, Me.tpDetail})
         Me.tpOverview.Text = "Kinetics"
