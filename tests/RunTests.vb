@@ -21,7 +21,6 @@ Public Class RunTests
                End Sub)
     End Sub
 
-
     <Fact>
     Public Sub GetInitialValues_TakesFittedValuesIntoCompartments()
         UI.Run(Sub()

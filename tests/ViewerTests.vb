@@ -22,9 +22,7 @@ Public Class ViewerTests
     <Fact>
     Public Sub OneResult_ShowsReportGraphsAndSummary()
         UI.Run(Sub()
-                   Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
-                   viewer.RFiles.Add(script("SFO"))
-                   viewer.startshow()
+                   Dim viewer = shown("SFO")
                    Dim dt50 = File.ReadAllLines(Path.ChangeExtension(script("SFO"), "kgo")).SkipWhile(Function(l) l <> "Estimated disappearance times:").First(Function(l) l.StartsWith("Parent ")).Split(" "c)(1)
                    Assert.Empty(UI.Messages)
                    Assert.Contains(dt50, viewer.rtfResultStd.Text)
