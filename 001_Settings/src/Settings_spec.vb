@@ -76,7 +76,6 @@ Public Class ProjectSettings
                 If MsgBox("Use last trial path?" & vbNewLine & My.Settings.myLastTrialPath, MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     value = My.Settings.myLastTrialPath
                 End If
-                value = My.Settings.myLastTrialPath
             End If
 
             ' Invalid path characters make FileInfo throw. The exception is swallowed, so such

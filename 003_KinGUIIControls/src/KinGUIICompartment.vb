@@ -170,7 +170,7 @@ Public Class KinGUIICompartment
             List.Clear()
 
             List.AddRange(XML_Info.MetaboliteFFArray)
-            Do Until i > List.Count - 1
+            Do Until i > XML_Info.MetaboliteFFArray.Length - 1
                 For Each met As String In XML_Info.Comp_Metabolites
                     If XML_Info.MetaboliteFFArray(i).MetabolitePosition.ToString = met Then
                         FoundMetList.Add(met)
@@ -178,7 +178,7 @@ Public Class KinGUIICompartment
                     End If
                 Next
                 If Not FoundMetList.Contains(XML_Info.MetaboliteFFArray(i).MetabolitePosition.ToString) Then
-                    List.RemoveAt(i)
+                    List.Remove(XML_Info.MetaboliteFFArray(i))
                 End If
                 i += 1
             Loop

@@ -143,6 +143,7 @@ Partial Public Class frmPathWay
                 .ForeColor = Color.Black
                 .Text = "IO dialog aborted by user"
             End With
+            KinGUIIModellFileName = ""
             Exit Sub
         End If
         '

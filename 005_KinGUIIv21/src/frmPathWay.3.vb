@@ -20,6 +20,7 @@ Partial Public Class frmPathWay
 
         MyResidueData = New ResidueData.ResidueData
         frmResidueData.ResidueData = New ResidueData.ResidueData
+        frmResidueData.Dispose()
         ' Retry is what the opener of this dialog receives. Closing through Exit instead leaves
         ' the result at Cancel.
         Me.DialogResult = System.Windows.Forms.DialogResult.Retry

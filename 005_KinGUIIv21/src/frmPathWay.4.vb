@@ -180,9 +180,9 @@ Partial Public Class frmPathWay
                                             Select Case Source
                                                 Case "M0_"
                                                     .M0.InitialValue = Double.Parse(InitValue).ToString
-                                                Case "kFast_"
+                                                Case "k1_"
                                                     .kFast.InitialValue = Double.Parse(InitValue).ToString
-                                                Case "kSlow_"
+                                                Case "k2_"
                                                     .kSlow.InitialValue = Double.Parse(InitValue).ToString
                                                 Case "tb_"
                                                     .tb.InitialValue = Double.Parse(InitValue).ToString
