@@ -338,21 +338,21 @@ Partial Public Class frmKinGUIIResultViewer
     End Sub
 
     Private Sub BothToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BothToolStripMenuItem.Click
-        SplitContainer1.Panel1Collapsed = True
+        SplitContainer1.Panel1Collapsed = False
         SplitContainer1.Panel2Collapsed = True
         SplitContainer3.Panel1Collapsed = False
         SplitContainer3.Panel2Collapsed = False
     End Sub
 
     Private Sub FitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles FitToolStripMenuItem.Click
-        SplitContainer1.Panel1Collapsed = True
+        SplitContainer1.Panel1Collapsed = False
         SplitContainer1.Panel2Collapsed = True
         SplitContainer3.Panel1Collapsed = False
         SplitContainer3.Panel2Collapsed = True
     End Sub
 
     Private Sub ResidualsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ResidualsToolStripMenuItem.Click
-        SplitContainer1.Panel1Collapsed = True
+        SplitContainer1.Panel1Collapsed = False
         SplitContainer1.Panel2Collapsed = True
         SplitContainer3.Panel1Collapsed = True
         SplitContainer3.Panel2Collapsed = False
