@@ -1,6 +1,8 @@
 # Stand-in for the R package KineticEval, which no registry serves. Written from the generated
 # scripts' calls and the result viewer's parsers only: a weighted least-squares fit of the
-# compartment model with optim and deSolve, and the report files (.kgo, .kgg) the viewer reads.
+# compartment model with optim and deSolve (observations with an NA residue or a weight that is
+# not finite are left out), for MCMC a random-walk Metropolis chain started from that fit, and
+# the report files (.kgo, .kgg) the viewer reads.
 
 ## The model as the script gives it: one list per compartment.
 mkinmod.full <- function(..., inpartri = "default", outpartri = "default") {
@@ -19,7 +21,9 @@ kinetic.parameters <- list(SFO = c("k", "M0"), DFOP = c("k1", "k2", "g", "M0"),
                            HS = c("k1", "k2", "tb", "M0"), FOMC = c("alpha", "beta", "M0"))
 
 ## One row per parameter: name, compartment, start value, fixed, bounds. Without a sink the
-## last formation fraction is 1 minus the others, so it is fixed by the model ("KinGUII").
+## last formation fraction is 1 minus the others, so it is fixed by the model ("KinGUII"); a
+## compartment with neither sink nor metabolites keeps all it receives: its kinetic's parameters
+## are fixed by the model, its rates at 0.
 parameter.table <- function(model) {
   rows <- list()
   add <- function(name, cmp, spec, kinguii = FALSE)
@@ -30,7 +34,12 @@ parameter.table <- function(model) {
   for (cmp in names(model$compartments)) {
     x <- model$compartments[[cmp]]
     if (is.null(kinetic.parameters[[x$type]])) stop("Unknown kinetic '", x$type, "' for ", cmp)
-    for (p in kinetic.parameters[[x$type]]) add(paste0(p, "_", cmp), cmp, x[[p]])
+    closed <- !isTRUE(x$sink) && length(x$to) == 0
+    for (p in kinetic.parameters[[x$type]]) {
+      spec <- x[[p]]
+      if (closed && p %in% c("k", "k1", "k2", "alpha")) spec$ini <- 0
+      add(paste0(p, "_", cmp), cmp, spec, closed && p != "M0")
+    }
     for (i in seq_along(x$to)) {
       spec <- lapply(x$FF, function(v) v[i])
       add(paste0("f_", cmp, "_to_", x$to[i]), cmp, spec, !isTRUE(x$sink) && i == length(x$to))
@@ -104,7 +113,7 @@ KinEval <- function(model, evalMethod = "IRLS", optimMethod = "LM", plotfit = FA
   free <- params$name[!params$fixed]
   p <- setNames(params$ini, params$name)
   obs <- observations(model)
-  used <- !is.na(obs$observed)
+  used <- !is.na(obs$observed) & is.finite(obs$weight)
   solver <- if (is.null(ctr$odesolver)) "lsoda" else ctr$odesolver
   lower <- params$lower[!params$fixed]; upper <- params$upper[!params$fixed]
   variance.weight <- setNames(rep(1, length(model$compartments)), names(model$compartments))
@@ -143,10 +152,36 @@ KinEval <- function(model, evalMethod = "IRLS", optimMethod = "LM", plotfit = FA
   dimnames(covariance) <- list(free, free)
   loginfo("KinEval: %s fit of %d parameters to %d values, residual sum of squares %g",
           evalMethod, length(free), n, result$value)
+  samples <- NULL
+  if (evalMethod == "MCMC") {
+    samples <- mcmc.chain(ssr, result$par, covariance, sigma2, lower, upper, MCMCoptions)
+    loginfo("KinEval: MCMC chain of %d steps, %d samples kept", MCMCoptions$niter, nrow(samples))
+  }
   structure(list(model = model, params = params, par = p, free = free, obs = obs, df = df,
                  sigma = sqrt(sigma2), covariance = covariance, evalMethod = evalMethod,
                  optimMethod = optimMethod, algorithm = "L-BFGS-B", solver = solver,
-                 convergence = result$convergence), class = "KinEval")
+                 convergence = result$convergence, samples = samples), class = "KinEval")
+}
+
+## Random-walk Metropolis from the least-squares estimate: proposals from its covariance (a
+## hundredth of each value where it has none), Gaussian likelihood of the weighted residuals,
+## proposals outside the bounds refused. The first burninlength steps are dropped, then
+## outputlength samples are kept at even steps.
+mcmc.chain <- function(ssr, start, covariance, sigma2, lower, upper, options) {
+  step <- tryCatch(chol(covariance), error = function(e) diag(pmax(abs(start), 1e-3) / 100, length(start)))
+  chain <- matrix(start, options$niter, length(start), byrow = TRUE, dimnames = list(NULL, names(start)))
+  current <- start; loglik <- -ssr(start) / (2 * sigma2)
+  for (i in seq_len(options$niter)) {
+    proposal <- current + drop(rnorm(length(start)) %*% step)
+    if (all(proposal >= lower & proposal <= upper)) {
+      proposed <- -ssr(proposal) / (2 * sigma2)
+      if (log(runif(1)) < proposed - loglik) { current <- proposal; loglik <- proposed }
+    }
+    chain[i, ] <- current
+  }
+  after <- seq_len(options$niter)[-seq_len(options$burninlength)]
+  if (length(after) == 0) stop("MCMC: burninlength ", options$burninlength, " leaves no samples of ", options$niter)
+  chain[after[unique(round(seq(1, length(after), length.out = min(options$outputlength, length(after)))))], , drop = FALSE]
 }
 
 ## Time at which a compartment declined to the fraction left of its amount.
@@ -228,23 +263,23 @@ KinReport <- function(model, fit, version = "", filename = "KinReport") {
   curves <- data.frame(time = times, predict.amounts(model, p, times, fit$solver), check.names = FALSE)
   utils::write.table(curves, paste0(filename, ".kgg"), sep = "\t", quote = TRUE)
 
-  if (fit$evalMethod == "MCMC") mcmc.pictures(fit, se, correlation, filename)
+  if (fit$evalMethod == "MCMC") mcmc.pictures(fit$samples, filename)
   loginfo("KinReport: %s.kgo and %s.kgg written", filename, filename)
   invisible(out)
 }
 
-## Density of each parameter (normal around its estimate) and the parameter correlations.
-mcmc.pictures <- function(fit, se, correlation, filename) {
+## Density of each parameter and the parameter correlations, from the chain's samples.
+mcmc.pictures <- function(samples, filename) {
+  free <- colnames(samples)
   png(paste0(filename, ".Density.wmf"), width = 800, height = 600)
-  par(mfrow = c(ceiling(length(fit$free) / 2), 2))
-  for (name in fit$free) {
-    x <- seq(fit$par[[name]] - 4 * se[[name]], fit$par[[name]] + 4 * se[[name]], length.out = 200)
-    plot(x, dnorm(x, fit$par[[name]], se[[name]]), type = "l", main = name, xlab = "", ylab = "density")
-  }
+  par(mfrow = c(ceiling(length(free) / 2), 2))
+  for (name in free) plot(density(samples[, name]), main = name, xlab = "", ylab = "density")
   dev.off()
   png(paste0(filename, ".Correlation.wmf"), width = 600, height = 600)
-  image(seq_along(fit$free), seq_along(fit$free), correlation, zlim = c(-1, 1), axes = FALSE,
+  correlation <- suppressWarnings(cor(samples))
+  correlation[is.na(correlation)] <- 0
+  image(seq_along(free), seq_along(free), correlation, zlim = c(-1, 1), axes = FALSE,
         xlab = "", ylab = "", main = "Parameter correlation")
-  axis(1, seq_along(fit$free), fit$free); axis(2, seq_along(fit$free), fit$free)
+  axis(1, seq_along(free), free); axis(2, seq_along(free), free)
   dev.off()
 }
