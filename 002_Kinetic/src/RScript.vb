@@ -1,3 +1,5 @@
+Option Compare Text
+
 ''' <summary>
 ''' One generated R script: its file name without extension and its lines.
 ''' </summary>

@@ -1,3 +1,5 @@
+Option Compare Text
+
 ''' <summary>
 ''' A saved pathway model: its settings and the state of every compartment and arrow.
 ''' </summary>

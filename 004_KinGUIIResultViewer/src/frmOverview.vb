@@ -1,3 +1,5 @@
+Option Compare Text
+
 ''' <summary>
 ''' Gathers the results of several scripts: their curves, a summary row per compartment and
 ''' model, and the appendix of all reports.

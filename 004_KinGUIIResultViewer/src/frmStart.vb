@@ -1,3 +1,5 @@
+Option Compare Text
+
 ''' <summary>
 ''' Opener of viewers: a viewer's reset asks it for a fresh one.
 ''' </summary>

@@ -11,8 +11,6 @@ Partial Public Class frmPathWay
         InitializeComponent()
         MySettings = New Settings.GeneralSettings
         MyResidueData = New ResidueData.ResidueData
-        RScripts = New List(Of Kinetic.RScript)
-        Me.Text = "KinGUII v2.1"
     End Sub
 
     Private Sub frmPathWay_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -558,6 +558,7 @@ Partial Class frmPathWay
         Me.Controls.Add(Me.MenuStrip)
         Me.MainMenuStrip = Me.MenuStrip
         Me.Name = "frmPathWay"
+        Me.Text = "KinGUII v2.1"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.ResumeLayout(False)
         Me.PerformLayout()

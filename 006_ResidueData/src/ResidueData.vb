@@ -1,3 +1,5 @@
+Option Compare Text
+
 ''' <summary>
 ''' One residue data file: its name and one CompartmentResidueData per data column.
 ''' </summary>
