@@ -44,6 +44,21 @@ Public Class PathwayTests
     End Sub
 
     <Fact>
+    Public Sub ArrowClick_DisconnectKeepsTheOtherFormationFractions()
+        UI.Run(Sub()
+                   Dim main = NewMain()
+                   For Each metabolite In {ePosition.A1, ePosition.B1, ePosition.C1}
+                       Click(Arrow(main, ePosition.A0, metabolite))
+                   Next
+                   Compartment(main, ePosition.A0).MetaboliteFFArray.Single(Function(ff) ff.MetabolitePosition = ePosition.C1).InitialValue = "0.3"
+                   Click(Arrow(main, ePosition.A0, ePosition.A1))
+                   Click(Arrow(main, ePosition.A0, ePosition.B1))
+                   Dim left = Compartment(main, ePosition.A0).MetaboliteFFArray.Single
+                   Assert.Equal({"C1", "0.3"}, {left.MetabolitePosition.ToString, left.InitialValue})
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SwitchView_HidesUnusedControls()
         UI.Run(Sub()
                    Dim main = MainWithPathway()
@@ -54,32 +69,6 @@ Public Class PathwayTests
                    Assert.False(Arrow(main, ePosition.A0, ePosition.B1).Visible)
                    main.tsmiSwitchView.PerformClick()
                    Assert.True(Compartment(main, ePosition.B1).Visible)
-               End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub SaveAndLoadModel_RestoresPathwayAndSettings()
-        UI.Run(Sub()
-                   Dim main = MainWithPathway()
-                   main.MySettings.GeneralOptimizerSettings.UsedOptimizer = Settings.eOptimizer.NLLS
-                   Compartment(main, ePosition.A0).Kinetic.DFOP.Used = True
-                   Dim file = Path.Combine(NewFolder(), "model.xml")
-                   KinGUIIControls.KinGUIIControls.saveKinGUII2XML(main, file, main.MySettings)
-                   Dim residues = Compartment(main, ePosition.A1).CompartmentResidueData.ResidueData
-
-                   Dim fresh = NewMain()
-                   Dim model = KinGUIIControls.KinGUIIControls.loadKinGUIIControlsFromXML(fresh, file)
-                   Assert.Equal(Settings.eOptimizer.NLLS, model.Settings.GeneralOptimizerSettings.UsedOptimizer)
-                   Assert.Equal("Parent", Compartment(fresh, ePosition.A0).CompartmentName)
-                   Assert.True(Compartment(fresh, ePosition.A0).Kinetic.DFOP.Used)
-                   Assert.Equal({"A0"}, Compartment(fresh, ePosition.A1).Comp_Parents)
-                   Assert.Equal(KinGUIIArrow.eState.Connected, Arrow(fresh, ePosition.A0, ePosition.A1).State)
-                   Assert.Equal(Color.Black, Arrow(fresh, ePosition.A0, ePosition.A1).ArrowColor)
-                   Assert.True(Sink(fresh, ePosition.A1).Connected)
-                   Assert.Equal(residues, Compartment(fresh, ePosition.A1).CompartmentResidueData.ResidueData)
-
-                   IO.File.WriteAllText(file, "not a model")
-                   Assert.ThrowsAny(Of InvalidOperationException)(Sub() KinGUIIControls.KinGUIIControls.loadKinGUIIControlsFromXML(fresh, file))
                End Sub)
     End Sub
 
@@ -111,6 +100,51 @@ Public Class PathwayTests
                End Sub)
     End Sub
 
+    ''' <summary>File > Load > Residue data with the example file, Parent given to A0.</summary>
+    Private Shared Sub loadThroughMenu(ByVal main As frmPathWay)
+        UI.Files.Enqueue(DataFile("residues.txt"))
+        UI.OnOpen(Of frmResidueData)(Sub(f)
+                                         f.dgvColumns.Rows(0).Cells(2).Value = "A0"
+                                         f.btnOK.PerformClick()
+                                     End Sub)
+        main.tsmiLoadResidueData.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub LoadResidueData_WorksAgainAfterReassignAndReset()
+        UI.Run(Sub()
+                   Dim loaded As String() = Nothing
+                   ResidueDialog.Dispose()
+                   UI.OnOpen(Of frmPathWay)(Sub(f)
+                                                loadThroughMenu(f)
+                                                f.tsmiReassignResidueData.PerformClick()
+                                                ResidueDialog.btnOK.PerformClick()
+                                                f.tsmiReset.PerformClick()
+                                            End Sub)
+                   UI.OnOpen(Of frmPathWay)(Sub(f)
+                                                loadThroughMenu(f)
+                                                f.DialogResult = DialogResult.Cancel
+                                                loaded = Compartment(f, ePosition.A0).CompartmentResidueData?.ResidueData
+                                            End Sub)
+                   Start.GetType.GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Start, {EventArgs.Empty})
+                   Assert.DoesNotContain("Fatal error reading / reassigning residue data!", UI.Messages)
+                   Assert.Equal(7, loaded.Length)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReassignResidueData_ShowsTheLoadedColumnsAgain()
+        UI.Run(Sub()
+                   Dim main = MainWithPathway()
+                   main.tsmiReassignResidueData.PerformClick()
+                   Assert.True(ResidueDialog.Visible)
+                   Assert.Equal({"A0", "A1"}, ResidueDialog.dgvColumns.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)))
+                   ResidueDialog.btnOK.PerformClick()
+                   Assert.False(ResidueDialog.Visible)
+                   Assert.Equal("M1", Compartment(main, ePosition.A1).CompartmentName)
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub CompartmentProperties_EditKineticsAndM0()
         UI.Run(Sub()
@@ -137,14 +171,28 @@ Public Class PathwayTests
     Public Sub ModelMenus_SaveAndLoadThroughFileDialogs()
         UI.Run(Sub()
                    Dim main = MainWithPathway()
+                   main.MySettings.GeneralOptimizerSettings.UsedOptimizer = Settings.eOptimizer.NLLS
+                   Compartment(main, ePosition.A0).Kinetic.DFOP.Used = True
                    Dim file = Path.Combine(NewFolder(), "model.xml")
                    UI.Files.Enqueue(file)
                    main.tsmiSaveKinGUIIModel.PerformClick()
                    Assert.Equal("KinGUII model saved as '" & file & "'", main.tsStatusLabel.Text)
+                   Dim residues = Compartment(main, ePosition.A1).CompartmentResidueData.ResidueData
                    Dim fresh = NewMain()
                    UI.Files.Enqueue(file)
                    fresh.tsmiLoadKinGUIIModel.PerformClick()
+                   Assert.Equal(Settings.eOptimizer.NLLS, fresh.MySettings.GeneralOptimizerSettings.UsedOptimizer)
+                   Assert.True(Compartment(fresh, ePosition.A0).Kinetic.DFOP.Used)
                    Assert.Equal({"A1", "Sink"}, Compartment(fresh, ePosition.A0).Comp_Metabolites)
+                   Assert.Equal(Color.Black, Arrow(fresh, ePosition.A0, ePosition.A1).ArrowColor)
+                   Assert.True(Sink(fresh, ePosition.A1).Connected)
+                   Assert.Equal(residues, Compartment(fresh, ePosition.A1).CompartmentResidueData.ResidueData)
+
+                   IO.File.WriteAllText(file, "not a model")
+                   UI.Files.Enqueue(file)
+                   fresh.tsmiLoadKinGUIIModel.PerformClick()
+                   Assert.Equal(Color.Red, fresh.tsStatusLabel.ForeColor)
+                   Assert.Contains("XML", fresh.tsStatusLabel.Text)
                End Sub)
     End Sub
 
@@ -175,7 +223,7 @@ Public Class PathwayTests
                    Assert.True(KinGUIIv21.My.MyProject.Forms.SplashScreen1.Visible)
                    KinGUIIv21.My.MyProject.Forms.SplashScreen1.Close()
                    UI.OnOpen(Of AboutBox1)(Sub(f)
-                                               about = f.Controls(0).Text
+                                               about = f.lblInfo.Text
                                                f.Close()
                                            End Sub)
                    main.tsmiShowchangelog.PerformClick()

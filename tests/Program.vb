@@ -18,7 +18,7 @@ Public Module Program
     ''' <summary>A fresh pathway window as frmStart.Main, shown without blocking.</summary>
     Public Function NewMain() As frmPathWay
         If Start.Main IsNot Nothing Then Start.Main.Dispose()
-        ResidueDialog.ResidueData = New ResidueData.ResidueData
+        ResidueDialog.Dispose()
         Start.Main = New frmPathWay With {.myCaller = Start}
         Start.Main.Show()
         Return Start.Main

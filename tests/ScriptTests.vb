@@ -26,7 +26,6 @@ Public Class ScriptTests
                    Assert.True(File.Exists(Path.Combine(folder, "Trial1 LM SFO  Parent.R")))
                    Assert.True(File.Exists(Path.Combine(folder, "Trial1 LM FOMC Parent.R")))
                    Assert.Contains("Rscript.exe ""Trial1 LM SFO  Parent.R""", File.ReadAllText(Path.Combine(folder, "StartRScript.bat")))
-                   File.Copy(Path.Combine(folder, "Trial1 LM SFO  Parent.R"), "/tmp/sample.R", True)
                End Sub)
     End Sub
 End Class

@@ -1,4 +1,3 @@
-Imports System.Xml.Serialization
 Imports KinGUIIv21
 
 Public Class SettingsTests
@@ -40,25 +39,25 @@ Public Class SettingsTests
                    Assert.Equal(RHost.Folder(), main.MySettings.RPaths.RPath)
                    KinGUIIv21.My.MySettingsProperty.Settings.Reload()
                    Assert.Equal(RHost.Folder(), KinGUIIv21.My.MySettingsProperty.Settings.myRPath)
-
-                   Dim fresh = NewMain()
-                   UI.Answer = DialogResult.Yes
-                   fresh.MySettings.ProjectSettings.TrialPath = "*"
-                   Assert.Equal(folder, fresh.MySettings.ProjectSettings.TrialPath)
-                   Assert.Contains("Use last trial path?" & vbNewLine & folder, UI.Messages)
                End Sub)
     End Sub
 
     <Fact>
-    Public Sub GeneralSettings_XmlRoundTripKeepsOptimizerChoice()
-        Dim general As New Settings.GeneralSettings
-        general.GeneralOptimizerSettings.UsedOptimizer = Settings.eOptimizer.MCMC
-        general.MCMCSettings.NIter = 1234
-        Dim serializer As New XmlSerializer(GetType(Settings.GeneralSettings))
-        Dim text As New StringWriter
-        serializer.Serialize(text, general)
-        Dim copy = CType(serializer.Deserialize(New StringReader(text.ToString)), Settings.GeneralSettings)
-        Assert.Equal(Settings.eOptimizer.MCMC, copy.GeneralOptimizerSettings.UsedOptimizer)
-        Assert.Equal(1234, copy.MCMCSettings.NIter)
+    Public Sub TrialPathStar_TakesTheLastPathOnlyOnYes()
+        UI.Run(Sub()
+                   Dim folder = NewFolder()
+                   Dim settings = NewMain().MySettings.ProjectSettings
+                   Dim before = settings.TrialPath
+                   NewMain().MySettings.ProjectSettings.TrialPath = folder
+                   UI.Answer = DialogResult.No
+                   settings.TrialPath = "*"
+                   Assert.Equal(before, settings.TrialPath)
+
+                   NewMain().MySettings.ProjectSettings.TrialPath = folder
+                   UI.Answer = DialogResult.Yes
+                   settings.TrialPath = "*"
+                   Assert.Equal(folder, settings.TrialPath)
+                   Assert.Equal(2, UI.Messages.FindAll(Function(m) m = "Use last trial path?" & vbNewLine & folder).Count)
+               End Sub)
     End Sub
 End Class

@@ -11,10 +11,11 @@ Public Module UI
     Public ReadOnly Messages As New List(Of String)
     ''' <summary>The answer given to the next message boxes.</summary>
     Public Answer As DialogResult = DialogResult.OK
-    ''' <summary>File names given, in turn, to the next file dialogs.</summary>
+    ''' <summary>File names given, in turn, to the next file dialogs; Nothing cancels one.</summary>
     Public ReadOnly Files As New Queue(Of String)
     Private handlerFailure As Exception
     Private ReadOnly openHandlers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Private ReadOnly handledForms As New List(Of Form)
 
     Private Sub startThread()
         Dim thread As New Thread(Sub()
@@ -52,10 +53,11 @@ Public Module UI
         If failure Is Nothing Then failure = handlerFailure
         handlerFailure = Nothing
         openHandlers.Clear()
+        handledForms.Clear()
         If failure IsNot Nothing Then Throw New Exception("Failed on the UI thread: " & failure.Message & " Messages: " & String.Join(" | ", Messages), failure)
     End Sub
 
-    ''' <summary>Runs handler once on the next modal dialog of type T.</summary>
+    ''' <summary>Runs handler once on the next modal dialog of type T that got no handler yet.</summary>
     Public Sub OnOpen(Of T As Form)(ByVal handler As Action(Of T))
         openHandlers.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) handler(CType(f, T))))
     End Sub
@@ -79,22 +81,28 @@ Public Module UI
                 Dim text = form.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(If(text Is Nothing, form.Text, CStr(text.GetValue(form))))
                 Dim buttons = form.Controls.OfType(Of Button).ToList
-                Dim button = If(buttons.FirstOrDefault(Function(b) b.DialogResult = Answer), buttons.FirstOrDefault)
+                Dim button = If(buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = UI.Answer.ToString), buttons.FirstOrDefault)
                 If button Is Nothing Then form.Close() Else button.PerformClick()
                 Continue For
             End If
             If answer AndAlso form.GetType.Name = "DialogForm" AndAlso Files.Count > 0 Then
                 Dim dialog = field(form, "owner")
                 If TypeOf dialog Is FileDialog Then
-                    CType(field(dialog, "fileNameComboBox"), ComboBox).Text = Files.Dequeue
+                    Dim name = Files.Dequeue
+                    If name Is Nothing Then
+                        CType(field(dialog, "cancelButton"), Button).PerformClick()
+                        Continue For
+                    End If
+                    CType(field(dialog, "fileNameComboBox"), ComboBox).Text = name
                     CType(field(dialog, "openSaveButton"), Button).PerformClick()
                     Continue For
                 End If
             End If
-            Dim found = If(Not answer AndAlso form.Modal, openHandlers.FindIndex(Function(pair) pair.Key Is form.GetType), -1)
+            Dim found = If(Not answer AndAlso form.Modal AndAlso Not handledForms.Contains(form), openHandlers.FindIndex(Function(pair) pair.Key Is form.GetType), -1)
             If found >= 0 Then
                 Dim handler = openHandlers(found).Value
                 openHandlers.RemoveAt(found)
+                handledForms.Add(form)
                 form.BeginInvoke(Sub()
                                      Try
                                          handler(form)

@@ -19,6 +19,13 @@ Public Class ViewerTests
         Return KinGUIIResultViewer.My.MyProject.Forms.frmOverview
     End Function
 
+    Private Shared Function shown(ByVal model As String) As frmKinGUIIResultViewer
+        Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
+        viewer.RFiles.Add(script(model))
+        viewer.startshow()
+        Return viewer
+    End Function
+
     <Fact>
     Public Sub OneResult_ShowsReportGraphsAndSummary()
         UI.Run(Sub()
@@ -32,11 +39,6 @@ Public Class ViewerTests
                    Assert.Contains("KinEval", viewer.rtbRScript.Text)
                    Assert.True(viewer.myPaneFit.CurveList("GRParent").IsVisible)
                    Assert.True(viewer.myPaneResidue.CurveList(0).Points.Count > 0)
-
-                   viewer.tscbxShowCompounds.SelectedIndex = 1
-                   Assert.True(viewer.myPaneFit.CurveList("GRM1").IsVisible)
-                   Assert.False(viewer.myPaneFit.CurveList("GRParent").IsVisible)
-                   Assert.Contains("M1", viewer.myPaneFit.Title.Text)
                    viewer.Close()
                End Sub)
     End Sub
@@ -44,6 +46,7 @@ Public Class ViewerTests
     <Fact>
     Public Sub TwoResults_FillTheOverview()
         UI.Run(Sub()
+                   Overview.Dispose()
                    Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
                    viewer.RFiles.AddRange({script("SFO"), script("DFOP")})
                    viewer.startshow()
@@ -56,13 +59,6 @@ Public Class ViewerTests
                    Assert.Contains(Overview.myPaneOverview.CurveList, Function(c) c.IsVisible AndAlso c.Label.Text = " (SFO)M1")
                End Sub)
     End Sub
-
-    Private Shared Function shown(ByVal model As String) As frmKinGUIIResultViewer
-        Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
-        viewer.RFiles.Add(script(model))
-        viewer.startshow()
-        Return viewer
-    End Function
 
     <Fact>
     Public Sub ReadOutputFile_ShowsTheChosenScript()
@@ -77,33 +73,72 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
-    Public Sub LayoutPreferencesAppendixAndCopy()
+    Public Sub PickCompound_ShowsItsGraphs()
         UI.Run(Sub()
                    Dim viewer = shown("SFO")
-                   viewer.FitToolStripMenuItem.PerformClick()
-                   Assert.True(viewer.SplitContainer1.Panel2Collapsed)
-                   Assert.True(viewer.SplitContainer3.Panel2Collapsed)
-                   viewer.ReportToolStripMenuItem.PerformClick()
-                   Assert.False(viewer.SplitContainer1.Panel2Collapsed)
-                   viewer.AllToolStripMenuItem.PerformClick()
-                   Assert.False(viewer.SplitContainer3.Panel2Collapsed)
+                   viewer.tscbxShowCompounds.SelectedIndex = 1
+                   Assert.True(viewer.myPaneFit.CurveList("GRM1").IsVisible)
+                   Assert.False(viewer.myPaneFit.CurveList("GRParent").IsVisible)
+                   Assert.Contains("M1", viewer.myPaneFit.Title.Text)
+                   viewer.Close()
+               End Sub)
+    End Sub
 
+    <Fact>
+    Public Sub Layout_ShowsGraphsOrReport()
+        UI.Run(Sub()
+                   Dim viewer = shown("SFO")
+                   Dim layout = Function() {viewer.zedPlot.Visible, viewer.zedResidues.Visible, viewer.TabControl.Visible}
+                   viewer.FitToolStripMenuItem.PerformClick()
+                   Assert.Equal({True, False, False}, layout())
+                   viewer.ResidualsToolStripMenuItem.PerformClick()
+                   Assert.Equal({False, True, False}, layout())
+                   viewer.BothToolStripMenuItem.PerformClick()
+                   Assert.Equal({True, True, False}, layout())
+                   viewer.ReportToolStripMenuItem.PerformClick()
+                   Assert.Equal({False, False, True}, layout())
+                   viewer.AllToolStripMenuItem.PerformClick()
+                   Assert.Equal({True, True, True}, layout())
+                   viewer.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Preferences_TitleFollowsAndIsSaved()
+        UI.Run(Sub()
+                   Dim viewer = shown("SFO")
                    Dim title = "Fit " & Guid.NewGuid.ToString("N")
                    viewer.txtFitTitle.Text = title
                    Assert.StartsWith(title, viewer.myPaneFit.Title.Text)
                    viewer.tsmiSaveTitle2pref.PerformClick()
                    KinGUIIResultViewer.My.MySettingsProperty.Settings.Reload()
                    Assert.Equal(title, KinGUIIResultViewer.My.MySettingsProperty.Settings.FitTitle)
+                   viewer.Close()
+               End Sub)
+    End Sub
 
+    <Fact>
+    Public Sub SaveAppendix_WritesTheReportAsRtf()
+        UI.Run(Sub()
+                   Dim viewer = shown("SFO")
+                   viewer.tsmiStdAppendix.PerformClick()
                    Dim rtf = Path.Combine(NewFolder(), "appendix.rtf")
                    UI.Files.Enqueue(rtf)
                    viewer.SaveAppendixToolStripMenuItem.PerformClick()
                    Assert.StartsWith("{\rtf", File.ReadAllText(rtf))
                    Assert.Contains("Parent", File.ReadAllText(rtf))
+                   viewer.Close()
+               End Sub)
+    End Sub
 
+    <Fact>
+    Public Sub RightClick_CopiesTheReport()
+        UI.Run(Sub()
+                   Dim viewer = shown("SFO")
                    viewer.rtfResultStd.GetType.GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(viewer.rtfResultStd, {New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)})
                    Assert.Contains("Copied to clipboard", UI.Messages)
                    Assert.Equal(viewer.rtfResultStd.Text, Clipboard.GetText)
+                   viewer.Close()
                End Sub)
     End Sub
 
@@ -111,7 +146,13 @@ Public Class ViewerTests
     Public Sub MCMCResult_ShowsDensityAndCorrelationPictures()
         UI.Run(Sub()
                    Dim main = MainWithPathway()
-                   main.MySettings.GeneralOptimizerSettings.UsedOptimizer = Settings.eOptimizer.MCMC
+                   UI.OnOpen(Of KinGUIIv21.frmSettings)(Sub(f)
+                                                            Grid.Edit(f.PGridSettings, "Used optimizer", Settings.eOptimizer.MCMC, "General")
+                                                            Grid.Edit(f.PGridSettings, "No of Iterations", 300, "MCMC")
+                                                            Grid.Edit(f.PGridSettings, "Burn-in length", 100, "MCMC")
+                                                            f.Close()
+                                                        End Sub)
+                   main.tsmiOptimizer.PerformClick()
                    Dim folder = RunScripts(main)
                    Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
                    viewer.RFiles.Add(Path.Combine(folder, "Trial1 LM SFO  Parent.R"))
@@ -119,7 +160,7 @@ Public Class ViewerTests
                    Assert.True(viewer.tsmiMCMCGraphs.Available)
                    Dim pictures As Integer = 0
                    UI.OnOpen(Of frmMCMCGraphs)(Sub(f)
-                                                   pictures = f.Controls(0).Controls.OfType(Of PictureBox).Count(Function(p) p.Image IsNot Nothing)
+                                                   pictures = {f.picDensity, f.picCorrelation}.Count(Function(p) p.Image IsNot Nothing)
                                                    f.Close()
                                                End Sub)
                    viewer.tsmiMCMCGraphs.PerformClick()
@@ -128,13 +169,22 @@ Public Class ViewerTests
     End Sub
 
     <Fact>
-    Public Sub ViewerProgram_StartsWithScriptsOnItsCommandLine()
+    Public Sub ViewerProgram_ShowsTheScriptOnItsCommandLine()
         Dim exe = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location), "KinGUIIResultViewer.exe")
         Dim scriptFile As String = Nothing
         UI.Run(Sub() scriptFile = script("SFO"))
+        Dim windows = ""
         Using viewer = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & scriptFile & """") With {.UseShellExecute = False})
-            Assert.False(viewer.WaitForExit(8000))
+            For i = 1 To 60
+                Using search = Process.Start(New ProcessStartInfo("xdotool", "search --name """ & Path.GetFileNameWithoutExtension(scriptFile) & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    windows = search.StandardOutput.ReadToEnd.Trim
+                    search.WaitForExit()
+                End Using
+                If windows <> "" Then Exit For
+                Threading.Thread.Sleep(500)
+            Next
             viewer.Kill()
         End Using
+        Assert.NotEqual("", windows)
     End Sub
 End Class
