@@ -49,9 +49,10 @@ Public Class RunTests
                    parent.Kinetic.SFO.Used = False
                    parent.Kinetic.HS.Used = True
                    Dim folder = RunScripts(main)
-                   UI.Files.Enqueue(Path.Combine(folder, "Trial1 LM HS   Parent.R"))
+                   Dim script = "Trial1 LM HS   Parent"
+                   UI.Files.Enqueue(Path.Combine(folder, script & ".R"))
                    main.tsmiGetInitialValues.PerformClick()
-                   Assert.Equal({estimate(folder, "Trial1 LM HS   Parent", "k1_Parent"), estimate(folder, "Trial1 LM HS   Parent", "k2_Parent")},
+                   Assert.Equal({estimate(folder, script, "k1_Parent"), estimate(folder, script, "k2_Parent")},
                                 {parent.Kinetic.HS.kFast.InitialValue, parent.Kinetic.HS.kSlow.InitialValue})
                End Sub)
     End Sub

@@ -91,10 +91,10 @@ Public Module UI
                     Dim name = Files.Dequeue
                     If name Is Nothing Then
                         CType(field(dialog, "cancelButton"), Button).PerformClick()
-                        Continue For
+                    Else
+                        CType(field(dialog, "fileNameComboBox"), ComboBox).Text = name
+                        CType(field(dialog, "openSaveButton"), Button).PerformClick()
                     End If
-                    CType(field(dialog, "fileNameComboBox"), ComboBox).Text = name
-                    CType(field(dialog, "openSaveButton"), Button).PerformClick()
                     Continue For
                 End If
             End If
