@@ -42,8 +42,8 @@ Public Class DFOP
       End Get
       Set(ByVal value As String)
          ' The string value is converted to Double implicitly. For a DT50 of 10, ln(2)/10 =
-         ' 0.0693147 is stored as "0.0693". A DT50 of 0 gives Infinity rather than an exception.
-         k1.InitialValue = System.Math.Round(System.Math.Log(2) / value, 4)
+         ' 0.0693147 is stored as "0.06931". A DT50 of 0 gives Infinity rather than an exception.
+         k1.InitialValue = (System.Math.Log(2) / value).ToString("G4")
       End Set
    End Property
    <System.ComponentModel.DisplayName("Rate constant 2 (k2)")> _
@@ -68,7 +68,7 @@ Public Class DFOP
          Return System.Math.Round(System.Math.Log(2) / Double.Parse(k2.InitialValue), 3)
       End Get
       Set(ByVal value As String)
-         k2.InitialValue = System.Math.Round(System.Math.Log(2) / value, 4)
+         k2.InitialValue = (System.Math.Log(2) / value).ToString("G4")
       End Set
    End Property
    <System.ComponentModel.DisplayName("g")> _

@@ -36,9 +36,9 @@ Imports ToolBox.Common
             Return Math.Round(Math.Log(2) / (Double.Parse(kFast.InitialValue)), 3)
         End Get
         Set(ByVal value As String)
-            ' The getter rounds to 3 places and the setter to 4, so a typed DT50 does not
-            ' round-trip. Entering 10 stores k = 0.0693, which then reads back as 10.002.
-            kFast.InitialValue = Math.Round(Math.Log(2) / (CType(value, Double)), 4)
+            ' The getter rounds to 3 places and the setter to 4 significant digits, so a typed
+            ' DT50 does not round-trip. Entering 10 stores k = 0.06931, which reads back as 10.001.
+            kFast.InitialValue = (Math.Log(2) / (CType(value, Double))).ToString("G4")
         End Set
     End Property
     <DisplayName("Rate constant (kSlow)")> <Description("in 1/day")> <Xml.Serialization.XmlIgnore()> Public Property mkSlow() As String
@@ -54,7 +54,7 @@ Imports ToolBox.Common
             Return Math.Round(Math.Log(2) / (Double.Parse(kSlow.InitialValue)), 3)
         End Get
         Set(ByVal value As String)
-            kSlow.InitialValue = Math.Round(Math.Log(2) / (CType(value, Double)), 4)
+            kSlow.InitialValue = (Math.Log(2) / (CType(value, Double))).ToString("G4")
         End Set
     End Property
     <DisplayName("Breakpoint (tb)")> <Description("in days")> <Xml.Serialization.XmlIgnore()> Public Property mtb() As String

@@ -100,7 +100,7 @@ Public Class KineticParameter
         Get
             Dim outStr(-1) As String
             Try
-                outStr = createScript("ParName", 6).ToArray
+                outStr = createScript(ParameterName, 6).ToArray
             Catch ex As Exception
             End Try
             Return outStr
@@ -170,6 +170,7 @@ Public Class KineticParameter
     End Sub
     Public Sub New(ByVal Fixed As Boolean, ByVal InitialValue As String, ByVal LowerBound As String, ByVal UpperBound As String, ByVal ParameterName As String)
         Me.ParameterName = "ParameterName"
+        System.Windows.Forms.Application.CurrentCulture = New System.Globalization.CultureInfo("en-US")
         Me.Fixed = Fixed
         Me.InitialValue = InitialValue
         Me.LowerBound = LowerBound

@@ -40,9 +40,9 @@ Imports System.Xml.Serialization
             Return Math.Round(Math.Log(2) / Double.Parse(RateConstant.InitialValue), 3)
         End Get
         Set(value As String)
-            ' This sets k rather than DT50, rounded to 4 places, so the round trip drifts: DT50 10
-            ' stores k = 0.0693, which reads back as 10.002.
-            RateConstant.InitialValue = Math.Round(Math.Log(2) / CDbl(value), 4)
+            ' This sets k rather than DT50, rounded to 4 significant digits, so the round trip
+            ' drifts a little: DT50 10 stores k = 0.06931, which reads back as 10.001.
+            RateConstant.InitialValue = (Math.Log(2) / CDbl(value)).ToString("G4")
         End Set
     End Property
     <XmlIgnore(), Browsable(True), Description("DT90 = ln(10)/k"), [ReadOnly](False), DisplayName("DT90")> Public Property DT90 As String
@@ -50,8 +50,8 @@ Imports System.Xml.Serialization
             Return Math.Round(Math.Log(10) / Double.Parse(RateConstant.InitialValue), 3)
         End Get
         Set(value As String)
-            ' Same as DT50: DT90 100 stores k = 0.023, which reads back as 100.112.
-            RateConstant.InitialValue = Math.Round(Math.Log(10) / CDbl(value), 4)
+            ' Same as DT50: DT90 100 stores k = 0.02303, which reads back as 99.982.
+            RateConstant.InitialValue = (Math.Log(10) / CDbl(value)).ToString("G4")
         End Set
     End Property
 
