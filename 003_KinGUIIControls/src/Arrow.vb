@@ -275,6 +275,8 @@ Public MustInherit Class Arrow
             ' released here.
             .Dispose()
         End With
+        myPen.Dispose()
+        invPen.Dispose()
     End Sub
 #End Region
 

@@ -211,9 +211,13 @@ Public Class KinGUIICompartment
                                                                                                       control.SinkParentPosition = ePosition.NotDefined)
 
 
-                ' First throws if no compartment on the form has this position with
-                ' SinkParentPosition NotDefined. The exception is not caught in this getter.
-                Compartments = ControlsCmp.Select(Function(control) control).First
+                ' A position with no compartment on the form gets an entry without a name, which
+                ' createScript writes by its position text.
+                Compartments = ControlsCmp.Select(Function(control) control).FirstOrDefault
+                If Compartments Is Nothing Then
+                    List.Add(New MetaboliteFF([Enum].Parse(GetType(ePosition), Metabolite), ""))
+                    Continue For
+                End If
                 List.Add(New MetaboliteFF(Compartments.PathwayPosition, Compartments.CompartmentName))
             Next
 
@@ -255,6 +259,7 @@ Public Class KinGUIICompartment
         format.LineAlignment = StringAlignment.Center
 
 
+        FGbrush.Dispose()
         ' Both states use a fixed 55 by 55 circle; only the colours differ.
         If Me.Connected = True Then
             Me.Height = 55
@@ -285,6 +290,8 @@ Public Class KinGUIICompartment
 
         Graphs.FillEllipse(onecolor, bounds)
         Graphs.DrawString(Text, Font, FGbrush, bounds, format)
+        gp.Dispose()
+        format.Dispose()
 
     End Sub
 

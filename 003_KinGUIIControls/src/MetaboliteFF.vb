@@ -110,9 +110,9 @@ Public Class MetaboliteFF
         End Get
         Set(value As String)
             Try
-                ' "inf" in any letter case skips Decimal parsing. Any other text must parse before
-                ' the range checks run.
-                If value.ToLower <> "inf" Then Decimal.Parse(value)
+                ' "inf" in any letter case is stored as typed, without the range checks. Any other
+                ' text must parse before the range checks run.
+                If value.ToLower <> "inf" Then Decimal.Parse(value) Else m_UpperBound = value : Exit Property
                 If value < 0 Then MsgBox("Upper boundary value can't be negative :" & value, vbExclamation) : Exit Property
                 If value > 1 Then MsgBox("Upper boundary value can't be > 1 :" & value, vbExclamation) : Exit Property
                 m_UpperBound = value
