@@ -324,10 +324,11 @@ Partial Public Class frmKinGUIIResultViewer
 
         For i = 0 To tok.Length - 1
             ' Header column i must name combo box item i, which getPredictedAndResidualPoints
-            ' filled, so that method has to run first. A mismatch is only reported and adds no
-            ' list for that column.
+            ' filled, so that method has to run first. A mismatch is reported and ends the
+            ' reading of the graph data.
             If Not tok(i) = tscbxShowCompounds.Items(i).ToString Then
                 MsgBox("Major error in *.kgg file", MsgBoxStyle.Critical)
+                Exit Sub
             Else
                 GraphListPredictedCurve.Add(New ZedGraph.PointPairList) 'initialisieren der Compoundnlisten Header ist NR vom Compound
             End If

@@ -217,7 +217,7 @@ Partial Public Class frmKinGUIIResultViewer
         AFit = getChapter(OutputFile, "Additional Statistics:", 2, "")
 
         ' Add datagridView-Table from FitVals (prepare rows according amount of compartments)
-        dgvSummary.Rows.Add(ErrorLevels.Count)
+        dgvSummary.Rows.Add(ErrorLevels.Count - 1)
 
         With rtnList
             lastName = "                        ".PadLeft(MaxLen)

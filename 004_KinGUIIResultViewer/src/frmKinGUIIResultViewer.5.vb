@@ -137,8 +137,6 @@ Partial Public Class frmKinGUIIResultViewer
                 CurrentParam = CurrentParam & "                 "
                 CurrentParam = CurrentParam & words(2).PadLeft("       St.Dev".Length)
 
-                ParamValues.Add(CurrentParam)
-                ParamEst.Add(CurrentParam)
             Else
                 CurrentParam = CurrentParam & words(1).PadLeft("     Estimate".Length)
                 CurrentParam = CurrentParam & words(3).PadLeft("     Lower 95% CI".Length)

@@ -425,7 +425,7 @@ Partial Public Class frmKinGUIIResultViewer
 
                   Try 'Similar to the DFOP
 
-                     FomcLine = First(FirstValueRow)
+                     FomcLine = FirstValueRow(i)
                      ResultValues = FomcLine.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
 
                      Try
@@ -503,7 +503,9 @@ Partial Public Class frmKinGUIIResultViewer
 
 
             ' The text report always uses the DT50 from the file, not the value worked out for the
-            ' grid. Each value is padded to 12 characters.
+            ' grid. Each value is padded to 12 characters. An NA that the catches above did not
+            ' rewrite, because the rate constants parsed, is shown as NA* too.
+            If ResultRow(1) = "NA" Then ResultRow(1) = "NA*"
             If (ResultRow(1) = "> 1000" OrElse ResultRow(1) = "NA*") Then
                tmpDT50_str &= ResultRow(1).PadLeft(Len("123456789012"))
             Else

@@ -250,7 +250,8 @@ Partial Public Class frmKinGUIIResultViewer
                 sss += ChapList2(jj).Substring(pred, res - pred - 1)
 
                 ' Row jj of each compartment joins row jj of the first one. A compartment with
-                ' more rows than the first runs past the end of ChapList.
+                ' more rows than the first gets new rows with its time and blank earlier columns.
+                If jj + 2 = ChapList.Count Then ChapList.Add(ChapList2(jj).Substring(0, time).PadRight(ChapList(1).Length - col1.Length - 1))
                 ChapList(jj + 2) = ChapList(jj + 2) + " " + sss
 
 

@@ -193,7 +193,7 @@ Partial Public Class frmKinGUIIResultViewer
                         .Cells(frmOverview.dgvOVChi2.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvChi2.Name).Value.ToString
                         .Cells(frmOverview.dgvOVr2.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvr2.Name).Value.ToString
                         ' FOMC rows get no T-test or rank in the overview.
-                        If Not TEST.Contains("FOMC") Then
+                        If Not TEST.ToUpper.Contains("FOMC") Then
                             .Cells(frmOverview.dgvOVT.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvT.Name).Value.ToString
                             .Cells(frmOverview.dgvRank.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvRank.Name).Value.ToString
                         End If
@@ -406,6 +406,7 @@ Partial Public Class frmKinGUIIResultViewer
         CCorrelationFileWMF = IO.Path.ChangeExtension(GraphDataFileName, ".Correlation.wmf")
         Dim CGraphForm As New frmMCMCGraphs(CDensityFileWMF, CCorrelationFileWMF)
         CGraphForm.ShowDialog()
+        CGraphForm.Dispose()
     End Sub
 
     Private Sub rtfResultDetailed_Click(sender As Object, e As EventArgs) Handles rtfResultDetailed.MouseDown, rtfResultStd.MouseDown, rtbRScript.MouseDown, rtfEquations.MouseDown

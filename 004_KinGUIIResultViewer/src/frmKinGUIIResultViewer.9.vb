@@ -57,14 +57,16 @@ Partial Public Class frmKinGUIIResultViewer
             .CheckPathExists = True
             .DefaultExt = ".rtf"
             .Filter = "Rich text file (*.rtf)|*.rtf"
-            ' Any failure to save or to open the file is silently ignored.
+            ' A failure to save the file is shown; one to open it is ignored.
             Try
                 If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                     rtbAppendix.SaveFile(.FileName, RichTextBoxStreamType.RichText)
                     ' Opens the saved file with the program Windows associates with .rtf.
                     System.Diagnostics.Process.Start(.FileName)
                 End If
+            Catch ex As System.ComponentModel.Win32Exception
             Catch ex As Exception
+                MsgBox("Appendix not saved" & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)
             End Try
         End With
     End Sub
@@ -98,12 +100,17 @@ Partial Public Class frmKinGUIIResultViewer
         SourceForm.rtbAppendix.AppendText(ControlChars.NewLine)
         ' Adds a paragraph and a page break so the graphs start on a new page.
         SourceForm.rtbAppendix.SelectedRtf = "{\rtf1 \par \page}"
+        ' When cmdversion is True, the overview gets this result only if it already has text whose
+        ' first line differs from this result's first line; when False, it does. Either way only
+        ' once: a result the overview already holds is not appended again. The answer is taken
+        ' once, before appending, and holds for every part of the result added below.
+        Dim toOverview As Boolean = False
         Try
-            ' When cmdversion is True, the overview gets this result only if it already has text
-            ' whose first line differs from this result's first line; when False, it always does.
-            ' Appending never changes the overview's first line, so the repeated checks below give
-            ' the same answer throughout one call.
-            If (frmOverview.rtbAppendix.Lines.Count <> 0 AndAlso frmOverview.rtbAppendix.Lines(0) <> rtfResultStd.Lines(0)) OrElse Not cmdversion Then
+            toOverview = ((frmOverview.rtbAppendix.Lines.Count <> 0 AndAlso frmOverview.rtbAppendix.Lines(0) <> rtfResultStd.Lines(0)) OrElse Not cmdversion) AndAlso Not frmOverview.rtbAppendix.Text.Contains(If(tsmiStdAppendix.Checked, rtfResultStd.Text, rtfResultDetailed.Text))
+        Catch ex As Exception
+        End Try
+        Try
+            If toOverview Then
                 If tsmiStdAppendix.Checked = True Then
                     frmOverview.rtbAppendix.AppendText(rtfResultStd.Text)
                 Else
@@ -128,7 +135,7 @@ Partial Public Class frmKinGUIIResultViewer
             SourceForm.rtbAppendix.AppendText(ControlChars.NewLine)
 
             Try
-                If (frmOverview.rtbAppendix.Lines.Count <> 0 AndAlso frmOverview.rtbAppendix.Lines(0) <> rtfResultStd.Lines(0)) OrElse Not cmdversion Then
+                If toOverview Then
                     frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
                     frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
                     frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
@@ -144,7 +151,7 @@ Partial Public Class frmKinGUIIResultViewer
             Clipboard.SetImage(SourceForm.zedPlot.GraphPane.GetImage(500, 350, 300))
             SourceForm.rtbAppendix.Paste()
             Try
-                If (frmOverview.rtbAppendix.Lines.Count <> 0 AndAlso frmOverview.rtbAppendix.Lines(0) <> rtfResultStd.Lines(0)) OrElse Not cmdversion Then
+                If toOverview Then
                     frmOverview.rtbAppendix.Paste()
                 End If
             Catch ex As Exception
@@ -156,20 +163,19 @@ Partial Public Class frmKinGUIIResultViewer
             Clipboard.SetImage(SourceForm.zedResidues.GraphPane.GetImage(500, 350, 300))
             SourceForm.rtbAppendix.Paste()
             Try
-                If (frmOverview.rtbAppendix.Lines.Count <> 0 AndAlso frmOverview.rtbAppendix.Lines(0) <> rtfResultStd.Lines(0)) OrElse Not cmdversion Then
+                If toOverview Then
                     frmOverview.rtbAppendix.Paste()
                 End If
             Catch ex As Exception
 
             End Try
 
-            ' This newline and the page breaks below reach the overview without the check above.
-            frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
+            If toOverview Then frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
 
             ' No page break after the last compound, so the appendix does not end on a blank page.
             If i <> tscbxShowCompounds.Items.Count - 1 Then
                 SourceForm.rtbAppendix.SelectedRtf = "{\rtf1 \par \page}"
-                frmOverview.rtbAppendix.SelectedRtf = "{\rtf1 \par \page}"
+                If toOverview Then frmOverview.rtbAppendix.SelectedRtf = "{\rtf1 \par \page}"
             End If
 
         Next
@@ -181,9 +187,11 @@ Partial Public Class frmKinGUIIResultViewer
         SourceForm.rtbAppendix.AppendText(ControlChars.NewLine)
 
         Try
-            frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
-            frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
-            frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
+            If toOverview Then
+                frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
+                frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
+                frmOverview.rtbAppendix.AppendText(ControlChars.NewLine)
+            End If
         Catch ex As Exception
 
         End Try
