@@ -159,11 +159,10 @@ Partial Public Class frmPathWay
                 .Text = ex.Message
             End With
             ' This is cleared so that a failed load leaves no file name for a model that was not
-            ' loaded.
+            ' loaded. The current settings stay as they are.
             KinGUIIModellFileName = ""
+            Exit Sub
         End Try
-        ' This runs after a failed load as well. In that case the settings come from the new
-        ' KinGUIIXMLInfo created at the top, not from a file.
         MySettings = loadKinGUII2.Settings
         Dim msg As String = ""
     End Sub
@@ -197,6 +196,7 @@ Partial Public Class frmPathWay
         End Try
         Dim pForm As New frmModelProperties(model)
         pForm.ShowDialog()
+        pForm.Dispose()
         ' Focus goes back to the pathway window after the modal dialog closes.
         Me.Focus()
     End Sub
@@ -238,6 +238,8 @@ Partial Public Class frmPathWay
             End If
             viewRScriptsForm.ShowDialog()
         Catch ex As Exception
+        Finally
+            viewRScriptsForm.Dispose()
         End Try
     End Sub
     Private Sub tsmiSwitchView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiSwitchView.Click

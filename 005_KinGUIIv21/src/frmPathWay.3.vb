@@ -291,6 +291,7 @@ Partial Public Class frmPathWay
                     .StartInfo = robInfo
                     .Start()
                     .WaitForExit()
+                    .Dispose()
                 End With
             Catch ex As Exception
                 MsgBox(ex.Message)

@@ -239,7 +239,7 @@ Partial Public Class frmPathWay
     Private Function getChapter(ByVal TargetArray As String(), ByVal StartString$, Optional ByVal Offset% = 0, Optional ByVal EndString$ = "") As List(Of String)
         Dim myStringList As New List(Of String)
         Dim line$ = ""
-        Dim StartIndex = 0
+        Dim StartIndex = Offset
         For i = 0 To TargetArray.Length - 1
             line = TargetArray(i)
             If line.Contains(StartString) Then
@@ -249,6 +249,7 @@ Partial Public Class frmPathWay
                 Exit For
             End If
         Next
+        ' A heading on the first line or no heading at all leaves StartIndex at Offset: no chapter.
         If StartIndex = Offset Then
             Return myStringList
         End If

@@ -21,6 +21,11 @@ Public Class frmStart
 
     Private Sub StartForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim Run As Boolean = True
+        ' Activated fires again when a closed main window hands the focus back, while the loop
+        ' below still runs; that call leaves the loop to the first one.
+        Static Running As Boolean
+        If Running Then Exit Sub
+        Running = True
         Try
             ' Activated can fire more than once, so errors from closing the splash screen are
             ' ignored.
@@ -43,6 +48,7 @@ Public Class frmStart
                 Run = False
             End If
         End While
+        Running = False
         Me.Close()
     End Sub
 

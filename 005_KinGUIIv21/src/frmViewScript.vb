@@ -141,7 +141,7 @@ Public Class frmViewScript
                 .Add("# Trial           : " & frmStart.Main.MySettings.ProjectSettings.TrialName)
                 .Add("# Target path     : " & frmStart.Main.MySettings.ProjectSettings.TrialPath)
                 .Add("# Created         : on " & Format(Now, "dd MMM yyyy"))
-                .Add("#                   at " & Format(Now, "hh:mm"))
+                .Add("#                   at " & Format(Now, "HH:mm"))
                 .Add("#                   by " & System.Environment.UserName.ToString & " on " & My.Computer.Name & "(" & System.Environment.ProcessorCount & "CPUs)")
                 .Add("# KinGUII version : " & My.Application.Info.Version.ToString)
                 .Add("# Comments        : ")
@@ -418,8 +418,17 @@ Public Class frmViewScript
     ''' </summary>
     Public BatchFilename As String = ""
 
+    '! Save scripts from the menu: a failed save has shown its message, and the exception that
+    '! stops the other callers ends here.
+    Private Sub tsmiSaveScripts_Click(sender As Object, e As EventArgs) Handles tsmiSaveScripts.Click
+        Try
+            tsmiSave_Click(sender, e)
+        Catch ex As ArgumentException
+        End Try
+    End Sub
+
     '! Write R-scripts
-    Public Sub tsmiSave_Click(sender As Object, e As EventArgs) Handles tsmiSaveScripts.Click
+    Public Sub tsmiSave_Click(sender As Object, e As EventArgs)
         Dim frmSettings As New frmSettings
         Dim filename As String = ""
 
@@ -438,6 +447,8 @@ Public Class frmViewScript
         ' failure is rethrown as ArgumentException after a message, which tsmiSaveBatchFile_Click
         ' relies on to stop.
         RScripts = createRScriptMain()
+        ' Nothing means createRScriptMain failed and has shown its message.
+        If IsNothing(RScripts) Then Throw New ArgumentException
         For Each RScript As RScript In RScripts
             filename = Path.Combine(frmStart.Main.MySettings.ProjectSettings.TrialPath, RScript.FileName & ".R")
             Try
@@ -448,7 +459,7 @@ Public Class frmViewScript
                 Throw New ArgumentException
             End Try
         Next
-        stlblViewScript.Text = "Writing scripts OK! Path=" & Path.GetDirectoryName(filename)
+        stlblViewScript.Text = "Writing scripts OK! Path=" & frmStart.Main.MySettings.ProjectSettings.TrialPath
     End Sub
 
     Private Sub Copy2Clp_Click(sender As Object, e As EventArgs) Handles rtfDFOP.MouseDown, rtfFOMC.MouseDown, rtfHS.MouseDown, rtfSFO.MouseDown
