@@ -154,6 +154,8 @@ Public Class PathwayTests
                    UI.OnOpen(Of frmModelProperties)(Sub(f)
                                                         Assert.True(Grid.Edit(f.pgDetail, "Used", True, "DFOP"))
                                                         Assert.False(Grid.Edit(f.pgDetail, "Initial value", "-1", "Rate constant 1 (k1)"))
+                                                        Grid.Edit(f.pgDetail, "DT50", "20000", "SFO")
+                                                        Grid.Edit(f.pgData, "Upper bound", "Inf", "A1 M1")
                                                         f.btnM0.PerformClick()
                                                         f.Close()
                                                     End Sub)
@@ -161,6 +163,8 @@ Public Class PathwayTests
                    Assert.Contains("Initial value can't be negative : -1", UI.Messages)
                    Dim kinetic = Compartment(main, ePosition.A0).Kinetic
                    Assert.Equal({"100", "100", "100", "100"}, {kinetic.SFO.M0.InitialValue, kinetic.DFOP.M0.InitialValue, kinetic.HS.M0.InitialValue, kinetic.FOMC.M0.InitialValue})
+                   Assert.InRange(CDbl(kinetic.SFO.DT50), 19990.0, 20010.0)
+                   Assert.Equal("Inf", Compartment(main, ePosition.A0).MetaboliteFFArray.Single.UpperBound)
                    Dim view As New frmViewScript
                    Assert.Contains("type = ""DFOP""", view.rtfDFOP.Text)
                    Assert.Equal(2, view.RScripts.Count)
@@ -193,6 +197,7 @@ Public Class PathwayTests
                    fresh.tsmiLoadKinGUIIModel.PerformClick()
                    Assert.Equal(Color.Red, fresh.tsStatusLabel.ForeColor)
                    Assert.Contains("XML", fresh.tsStatusLabel.Text)
+                   Assert.Equal(Settings.eOptimizer.NLLS, fresh.MySettings.GeneralOptimizerSettings.UsedOptimizer)
                End Sub)
     End Sub
 
@@ -201,13 +206,21 @@ Public Class PathwayTests
         UI.Run(Sub()
                    Dim main = MainWithPathway()
                    Dim reopened As frmPathWay = Nothing
-                   UI.OnOpen(Of frmPathWay)(Sub(f) f.tsmiReset.PerformClick())
+                   Dim resetOver As Boolean = False
+                   Dim start As New frmStart
+                   Dim activate = Sub() start.GetType.GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(start, {EventArgs.Empty})
                    UI.OnOpen(Of frmPathWay)(Sub(f)
+                                                f.tsmiReset.PerformClick()
+                                                ' The start form is activated again as the window closes.
+                                                activate()
+                                                resetOver = True
+                                            End Sub)
+                   UI.OnOpen(Of frmPathWay)(Sub(f)
+                                                Assert.True(resetOver)
                                                 reopened = f
                                                 f.Close()
                                             End Sub)
-                   Dim start As New frmStart
-                   start.GetType.GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(start, {EventArgs.Empty})
+                   activate()
                    Assert.NotNull(reopened)
                    Assert.Null(ResidueDialog.ResidueData.CompartmentResidueData)
                    Assert.Equal("", Compartment(reopened, ePosition.A0).CompartmentName)

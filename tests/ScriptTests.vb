@@ -26,6 +26,19 @@ Public Class ScriptTests
                    Assert.True(File.Exists(Path.Combine(folder, "Trial1 LM SFO  Parent.R")))
                    Assert.True(File.Exists(Path.Combine(folder, "Trial1 LM FOMC Parent.R")))
                    Assert.Contains("Rscript.exe ""Trial1 LM SFO  Parent.R""", File.ReadAllText(Path.Combine(folder, "StartRScript.bat")))
+
+                   Click(Arrow(main, ePosition.A1, ePosition.B1))
+                   view.tsmiSaveScripts.PerformClick()
+                   Assert.Contains("No residue data assigned!", UI.Messages)
+                   Directory.Delete(folder, True)
+                   view.tsmiSaveScripts.PerformClick()
+                   Assert.Contains("Wrong Trial path ", UI.Messages)
+                   Dim empty = NewMain()
+                   empty.MySettings.ProjectSettings.TrialPath = NewFolder()
+                   empty.MySettings.ProjectSettings.TrialName = "Trial1"
+                   Dim none As New frmViewScript
+                   none.tsmiSaveScripts.PerformClick()
+                   Assert.Equal("Writing scripts OK! Path=" & empty.MySettings.ProjectSettings.TrialPath, none.stlblViewScript.Text)
                End Sub)
     End Sub
 End Class

@@ -20,10 +20,23 @@ Public Class ViewerTests
     End Function
 
     Private Shared Function shown(ByVal model As String) As frmKinGUIIResultViewer
+        Return shownFile(script(model))
+    End Function
+
+    Private Shared Function shownFile(ByVal scriptFile As String) As frmKinGUIIResultViewer
         Dim viewer As New frmKinGUIIResultViewer(Nothing, False)
-        viewer.RFiles.Add(script(model))
+        viewer.RFiles.Add(scriptFile)
         viewer.startshow()
         Return viewer
+    End Function
+
+    ''' <summary>The model's script and results copied to a new folder, the .kgo lines passed through edit.</summary>
+    Private Shared Function changedResult(ByVal model As String, ByVal edit As Func(Of IEnumerable(Of String), IEnumerable(Of String))) As String
+        Dim copy = Path.Combine(NewFolder(), Path.GetFileName(script(model)))
+        File.Copy(script(model), copy)
+        File.Copy(Path.ChangeExtension(script(model), "kgg"), Path.ChangeExtension(copy, "kgg"))
+        File.WriteAllLines(Path.ChangeExtension(copy, "kgo"), edit(File.ReadAllLines(Path.ChangeExtension(script(model), "kgo"))))
+        Return copy
     End Function
 
     <Fact>
@@ -39,6 +52,15 @@ Public Class ViewerTests
                    Assert.Contains("KinEval", viewer.rtbRScript.Text)
                    Assert.True(viewer.myPaneFit.CurveList("GRParent").IsVisible)
                    Assert.True(viewer.myPaneResidue.CurveList(0).Points.Count > 0)
+                   viewer.Close()
+
+                   ' Parent has one value fewer than M1, as when a parent residue is missing.
+                   viewer = shownFile(changedResult("SFO", Function(lines) lines.Where(Function(l) Not l.Contains(" 99.8 "))))
+                   Assert.Contains("Compartment M1", viewer.rtfResultDetailed.Text)
+                   viewer.Close()
+                   viewer = shownFile(changedResult("DFOP", Function(lines) lines.Select(Function(l) If(l.StartsWith("Parent ") AndAlso l.EndsWith(" DFOP"), "Parent NA 30 DFOP", l))))
+                   Assert.Contains("NA*", viewer.rtfResultStd.Text)
+                   Assert.Empty(UI.Messages)
                    viewer.Close()
                End Sub)
     End Sub
@@ -106,9 +128,14 @@ Public Class ViewerTests
     <Fact>
     Public Sub Preferences_TitleFollowsAndIsSaved()
         UI.Run(Sub()
+                   Overview.Dispose()
                    Dim viewer = shown("SFO")
                    Dim title = "Fit " & Guid.NewGuid.ToString("N")
+                   viewer.txtFitTitle.Text = title & "?"
+                   Dim appendix = Overview.rtbAppendix.Text
+                   Assert.Contains("Results of the kinetic evaluation", appendix)
                    viewer.txtFitTitle.Text = title
+                   Assert.Equal(appendix, Overview.rtbAppendix.Text)
                    Assert.StartsWith(title, viewer.myPaneFit.Title.Text)
                    viewer.tsmiSaveTitle2pref.PerformClick()
                    KinGUIIResultViewer.My.MySettingsProperty.Settings.Reload()
