@@ -126,7 +126,7 @@ Public Class PathwayTests
                                                 f.DialogResult = DialogResult.Cancel
                                                 loaded = Compartment(f, ePosition.A0).CompartmentResidueData?.ResidueData
                                             End Sub)
-                   Start.GetType.GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Start, {EventArgs.Empty})
+                   Activate(Start)
                    Assert.DoesNotContain("Fatal error reading / reassigning residue data!", UI.Messages)
                    Assert.Equal(7, loaded.Length)
                End Sub)
@@ -208,11 +208,10 @@ Public Class PathwayTests
                    Dim reopened As frmPathWay = Nothing
                    Dim resetOver As Boolean = False
                    Dim start As New frmStart
-                   Dim activate = Sub() start.GetType.GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(start, {EventArgs.Empty})
                    UI.OnOpen(Of frmPathWay)(Sub(f)
                                                 f.tsmiReset.PerformClick()
                                                 ' The start form is activated again as the window closes.
-                                                activate()
+                                                Activate(start)
                                                 resetOver = True
                                             End Sub)
                    UI.OnOpen(Of frmPathWay)(Sub(f)
@@ -220,7 +219,7 @@ Public Class PathwayTests
                                                 reopened = f
                                                 f.Close()
                                             End Sub)
-                   activate()
+                   Activate(start)
                    Assert.NotNull(reopened)
                    Assert.Null(ResidueDialog.ResidueData.CompartmentResidueData)
                    Assert.Equal("", Compartment(reopened, ePosition.A0).CompartmentName)

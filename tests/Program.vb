@@ -40,6 +40,11 @@ Public Module Program
         control.GetType.GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>Raises Activated, as a window manager does when the form gets the focus.</summary>
+    Public Sub Activate(ByVal form As Form)
+        form.GetType.GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {EventArgs.Empty})
+    End Sub
+
     Public Function DataFile(ByVal name As String) As String
         Return Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location), "data", name)
     End Function
