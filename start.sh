@@ -5,7 +5,7 @@ set -eu
 cd "$(dirname "$0")"
 app=out/KinGUII/bin
 mkdir -p "$app" out/WorkingDir
-cp -r 005_KinGUIIv21/src/bin/Debug/net48/. "$app"/
+cp -r KinGUIIv21/bin/Debug/net48/. "$app"/
 ln -sfn ../stubs/R-host out/R-host
 R CMD INSTALL --no-test-load -l stubs/R-host/library stubs/R-host/KineticEval >/dev/null 2>&1 || true
 export MONO_IOMAP=all
