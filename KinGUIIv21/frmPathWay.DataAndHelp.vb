@@ -1,12 +1,10 @@
 Option Compare Text
-Imports KinGUII
 Imports KinGUIIControls
 Imports System.IO
 Imports System.Xml
 Imports System.Xml.XPath
 Imports System.Xml.XmlDocument
 Imports Settings
-Imports KineticStandarts
 Partial Public Class frmPathWay
     Inherits System.Windows.Forms.Form
 

@@ -1,9 +1,7 @@
 Option Compare Text
 
 Imports System.IO
-Imports KinGUII
 Imports KinGUIIControls
-Imports KinGUIIPlot
 Partial Public Class frmPathWay
     Inherits System.Windows.Forms.Form
 
