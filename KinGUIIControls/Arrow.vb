@@ -220,8 +220,6 @@ Public MustInherit Class Arrow
         ' Swapping the caps makes the second line of a double arrow point the other way, even
         ' though it is drawn in the same direction as the first.
         Dim invPen As New Pen(ArrowColor, ArrowWidth)
-        Dim myPoint As New Point
-        Dim invPoint As New Point
         With myPen
             .StartCap = StartCap
             .EndCap = EndCap

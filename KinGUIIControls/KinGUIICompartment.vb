@@ -147,8 +147,8 @@ Public Class KinGUIICompartment
         Get
             Dim Metabolite As String = ""
             Dim ControlsCmp As IEnumerable(Of KinGUIICompartment) = Nothing
-            Dim Compartments As New KinGUIICompartment
-            Dim myForm As New Form
+            Dim Compartments As KinGUIICompartment
+            Dim myForm As Form
             Dim add As Boolean = True
             Dim List As New List(Of MetaboliteFF)
             Dim FoundMetList As New List(Of String)
@@ -249,7 +249,6 @@ Public Class KinGUIICompartment
         Dim bounds As Rectangle
         Dim gp As GraphicsPath
         Dim onecolor As Brush
-        Dim cBackGroundColor As System.Drawing.Color
         Dim cForeGroundColor As New Color
         Dim FGbrush As Brush = New System.Drawing.SolidBrush(cForeGroundColor)
         Dim format As StringFormat
@@ -265,13 +264,11 @@ Public Class KinGUIICompartment
             Me.Height = 55
             Me.Width = 55
 
-            cBackGroundColor = Color.Orange
             onecolor = Brushes.Orange
             FGbrush = Brushes.Black
         Else
             Me.Height = 55
             Me.Width = 55
-            cBackGroundColor = Color.DarkGray
             onecolor = Brushes.DarkGray
             FGbrush = Brushes.Gray
         End If
@@ -394,12 +391,10 @@ Public Class KinGUIICompartment
         ' Indexes 0 to 4 hold the to, ini, fixed, lower and upper vectors; index 5 holds the sink
         ' flag.
         Dim myLine(5) As String
-        Dim str As String = ""
         Dim myMet As String = ""
-        Dim parentName As String = ""
         Dim Metabolite As String = ""
 
-        Dim FormationFractionItem As New MetaboliteFF
+        Dim FormationFractionItem As MetaboliteFF
         Dim ControlsCmp As IEnumerable(Of MetaboliteFF) = Nothing
 
         ' No metabolites gives only sink = FALSE; a list holding just Sink gives only sink = TRUE.
@@ -485,7 +480,7 @@ Public Class KinGUIICompartment
 
     Private Function checkDoubleCompartmentnames(ByVal CompartmentName As String, ByVal MyPathwayPosition As ePosition) As String
         Dim ControlsCmp As IEnumerable(Of KinGUIICompartment)
-        Dim myForm As New Form
+        Dim myForm As Form
 
         If CompartmentName = "" Then
             Return ""

@@ -17,14 +17,9 @@ Partial Public Class frmKinGUIIResultViewer
    Private Function getDetailedOUT_DT50(OutputFile As String()) As List(Of String)
 
       Dim detOutStd As New List(Of String)
-      Dim DT90_Str As String
-      Dim DT50_Str As String
 
       Dim FirstValueRow As New System.Collections.Generic.List(Of String)
       Dim SecondValueRow As New System.Collections.Generic.List(Of String)
-      Dim ThirdValueRow As New System.Collections.Generic.List(Of String)
-      Dim tmpKinetic_Dummy As String = ""
-      Dim tmpPhrase_Dummy As String = ""
 
       Dim ResultRow As String() = {}
       Dim ResultValues As String() = {}
@@ -33,7 +28,6 @@ Partial Public Class frmKinGUIIResultViewer
       Dim DFOP_k1 As Double = 0
       Dim DFOP_k2 As Double = 0
       Dim tmpPhrase As String = ""
-      Dim tmpDummy_Str As String = ""
       Dim tmpDT50_str As String = ""
       Dim tmpDT90_Str As String = ""
       Dim tmpKinetic_Str As String = ""
@@ -54,9 +48,7 @@ Partial Public Class frmKinGUIIResultViewer
       FirstValueRow = getChapter(OutputFile, "Estimated disappearance times:", 2, "")
       SecondValueRow = getChapter(OutputFile, "Optimised parameters:", 2, "")
 
-      Dim wert As Double
       Dim i As Integer = 0
-      Dim j As Integer = 0
 
       For i = 0 To FirstValueRow.Count - 1    'Reads every line of the "Estimated disappearance times:" chapter and splits it in to a String array
          ' Expected tokens are the compartment name, DT50, DT90 and model name. A line with fewer

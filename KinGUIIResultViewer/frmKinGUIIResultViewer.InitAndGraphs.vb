@@ -186,7 +186,6 @@ Partial Public Class frmKinGUIIResultViewer
 
     Sub getPredictedAndResidualPoints(ByVal OutputFile() As String)
         Dim raw As New List(Of String)
-        Dim h As Integer = 0
         Dim buffy As String = ""
         Dim tok() As String = New String(-1) {}
         Dim tok2() As String = New String() {}
@@ -209,7 +208,6 @@ Partial Public Class frmKinGUIIResultViewer
         raw.RemoveAt(0)
 
         'check for compounds
-        buffy = raw.First
 
         ' Groups rows by their second token, the compound. Each pass takes the compound of the
         ' first remaining row, moves its rows out and keeps the rest for the next pass. Compounds
@@ -311,7 +309,6 @@ Partial Public Class frmKinGUIIResultViewer
         Dim tokLine As String() = New String() {}
         Dim time As Double = 0.0
         Dim result As Double = 0.0
-        Dim buffytoken As String = ""
 
         ' The first line must be the header starting with a quoted time; the rest of it holds the
         ' tab-separated compound names.
@@ -392,13 +389,6 @@ Public Header As New List(Of String)
 ''' </summary>
 Public Function getdetailedOUT(ByVal Outputfile As String(), ByVal Header As String()) As List(Of String)
     Dim detailedoutput As New List(Of String)
-    Dim InitialValues As New List(Of String)
-    Dim GoF As New List(Of String)
-    Dim ParamCIs As New List(Of String)
-    Dim buffy As String = ""
-    Dim buffy2 As String = ""
-    Dim buffy_array As String() = New String(-1) {}
-    Dim buffy3 As String = ""
 
     With detailedoutput
         .AddRange(Header)

@@ -17,12 +17,9 @@ Partial Public Class frmKinGUIIResultViewer
     Private Function getDetailedOUT_InitialValues(ByVal OutputFile() As String) As List(Of String)
         Dim rtnList As New List(Of String)
         Dim sparrowFound As New List(Of String)
-        Dim initialValueFound As New List(Of String)
-        Dim ParametersToRemove As New List(Of String)
         Dim tmpFF As New List(Of String)
         Dim FixedParameters As New List(Of String)
         Dim lastFF As String
-        Dim HelpArray As String()
         Dim line As String
         Dim lastLine As String
         Dim lastName As String = ""
@@ -30,11 +27,8 @@ Partial Public Class frmKinGUIIResultViewer
         Dim fixedSpace As New List(Of String)
 
         Dim HelpParameters As String()
-        Dim PadIntend As String
-        Dim cut As String
         Dim i As Integer
 
-        HelpArray = New String() {}
         HelpArray2 = New String() {}
         HelpParameters = New String() {}
         lastLine = ""
@@ -194,7 +188,6 @@ Partial Public Class frmKinGUIIResultViewer
         Dim lastName As String = ""
         Dim ChiOfFit As String = ""
         Dim HelpArray As String()
-        Dim line As String
         Dim cut As String = ""
         ' Column width is 12.
         Dim i As Integer = "123456789012".Length()

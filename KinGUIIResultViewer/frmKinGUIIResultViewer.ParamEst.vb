@@ -19,15 +19,9 @@ Partial Public Class frmKinGUIIResultViewer
 
       Dim CurrentLine As String = ""
       Dim CurrentLine2 As String = ""
-      Dim lineParts() As String = {}
-      Dim Parameter = ""
-      Dim ParameterMCMC = ""
       Dim hasNonInvertableHessian As Boolean = False
       Dim HessianText As String = "* Hessian not invertible – NA was calculated for standard deviation, confidence interval and t-test."
       Dim parm1 As String = ""
-      Dim step1 As Integer = 0
-      Dim s As String = ""
-      Dim tmpVal As String = ""
       Dim Sy() As String = {}
 
       ChapterFileContent.Clear()
@@ -269,7 +263,6 @@ Partial Public Class frmKinGUIIResultViewer
       Next
 
       DetailedOut.Add(" ")
-      FixedParameters = New List(Of String)
       FixedParameters = getChapter(OutputFile, "Fixed parameter values:", 0, "")
       ChapterFileContent = getChapter(OutputFile, "Estimated formation fractions:", 2, "")
       ChapterFileContent1.Clear()

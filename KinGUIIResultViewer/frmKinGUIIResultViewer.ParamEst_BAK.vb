@@ -16,17 +16,9 @@ Partial Public Class frmKinGUIIResultViewer
         Dim Line As String = ""
         Dim CurrentParam As String = ""
         Dim words() As String = {}
-        Dim CurrentHalf As String = ""
-        Dim otherHalf As String = ""
 
-        Dim Invertible As Boolean = False
-        Dim hessian As String = "Hessian not invertible – NA was calculated for standard deviation, confidence interval and t-test."
-        Dim Ci_First As String
-        Ci_First = ""
-        Dim DegFree As Integer = 0
         Dim LineRank As String = ""
         Dim linestr As String = ""
-        Dim RankValues() As String = {}
 
         FixedVal.Clear()
 
@@ -66,7 +58,6 @@ Partial Public Class frmKinGUIIResultViewer
         ParamEst.Add("  Degrees of Freedom : " & words(5))
 
         FixedVal = getChapter(OutputFile, "Optimised parameters:", 2, "")
-        Dim localParamwoCorr As New List(Of String)
 
         For Each Line In FixedVal
             If Line.StartsWith("---") Then Exit For
@@ -112,8 +103,6 @@ Partial Public Class frmKinGUIIResultViewer
             ' Rows with NA get placeholders: CI -Inf to +Inf, St.Dev +Inf, p 0.5. The row still
             ' needs six tokens. CurrentParam is emptied here, so only LineRank keeps the name.
             If FixedVal.Item(i).Contains("NA") Then
-
-                CurrentParam = ""
 
                 CurrentParam = ""
 

@@ -90,7 +90,6 @@ Partial Public Class frmKinGUIIResultViewer
                 ' push Sourcefunctions to 11. The header needs at least 7 lines, or Insert throws
                 ' into the prompt below.
                 Header.Insert(7, "# Sourcefunctions : " & Trim(Replace(myString.First, "Version:", "", 1, -1, CompareMethod.Text)))
-                myString = Filter(MyForm.OutputFile, "Package:", True, CompareMethod.Text)
                 myString = Filter(MyForm.OutputFile, "R version", True, CompareMethod.Text)
                 Header.Insert(7, "# R version       : " & Trim(Replace(myString.First, "R version ", "", 1, -1, CompareMethod.Text)))
                 Header.Insert(7, "# Viewer version  : " & VersionNumber)
@@ -167,8 +166,6 @@ Partial Public Class frmKinGUIIResultViewer
             ' Curve i is taken from GraphListPredictedCurve(i), so that list must hold one entry
             ' per compound in the same order as the combo box.
             For i = 0 To tscbxShowCompounds.Items.Count - 1
-                ThisItem = New LineItem(TEST & tscbxShowCompounds.Items(i).ToString)
-
                 ThisItem = frmOverview.myPaneOverview.AddCurve(TEST & tscbxShowCompounds.Items(i).ToString, MyForm.GraphListPredictedCurve(i), myColor)
                 With ThisItem
                     .Symbol.Type = SymbolType.None
@@ -410,7 +407,7 @@ Partial Public Class frmKinGUIIResultViewer
     End Sub
 
     Private Sub rtfResultDetailed_Click(sender As Object, e As EventArgs) Handles rtfResultDetailed.MouseDown, rtfResultStd.MouseDown, rtbRScript.MouseDown, rtfEquations.MouseDown
-        Dim myrtb As New RichTextBox
+        Dim myrtb As RichTextBox
         myrtb = CType(sender, RichTextBox)
         ' e is cast to MouseEventArgs, which holds because only MouseDown is handled. A
         ' right-click copies the whole text, not the selection.

@@ -24,14 +24,11 @@ Partial Public Class frmKinGUIIResultViewer
         Dim tmp As String = ""
         Dim EF As String = ""
         Dim Rsq As String = ""
-        Dim corr As Double = 0
 
         Dim Correlation As New List(Of String)
         Dim Parameters As New List(Of String)
-        Dim lastBlock As New List(Of String)
         Dim sarr3() As String = {}
         Dim lineFornatted As String = ""
-        Dim errtxt As String = ""
         Dim errFlag As Boolean = False
         Dim errorStr As String = "*Hessian not invertible"
 
@@ -50,7 +47,6 @@ Partial Public Class frmKinGUIIResultViewer
         End With
 
         'get Additional Statistics
-        Dim b1 As Boolean = False
 
 
         Parameters.Clear()
@@ -164,7 +160,6 @@ Partial Public Class frmKinGUIIResultViewer
         Dim res As Integer = 0
         Dim jj As Integer = 0
 
-        Dim tmpS2 As String = ""
 
         With headings
             .Add("# ---------------------------------")
@@ -214,7 +209,6 @@ Partial Public Class frmKinGUIIResultViewer
 
         tmpAr = getChapter(OutputFile, "Data:", 2).ToArray
 
-        tmpS2 = "".PadLeft(time + 1) + col1(0)
 
         ' Each pass takes every line of the compartment named in the first remaining line and
         ' keeps the rest. At least one line goes per pass, so the loop ends.
@@ -377,7 +371,6 @@ Partial Public Class frmKinGUIIResultViewer
 
     Private Sub tsmiReadOutputFile_Click(sender As Object, e As EventArgs) Handles tsmiReadOutputFile.Click
         Dim dlg As New OpenFileDialog
-        Dim contents As String = ""
         ' A viewer holds one set of files. Once RFiles is filled, further loads are refused.
         If RFiles.Count <> 0 Then
             MsgBox("Open another instance of the viewer!", MsgBoxStyle.Exclamation)
@@ -391,11 +384,6 @@ Partial Public Class frmKinGUIIResultViewer
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 RFiles.AddRange(.FileNames)
                 startshow()
-                Try
-                Catch ex As Exception
-
-                End Try
-
             Else
                 Exit Sub
             End If
@@ -403,7 +391,6 @@ Partial Public Class frmKinGUIIResultViewer
     End Sub
 
     Public Sub startshow()
-        Dim arr As String()
 
         If RFiles.Count = 0 Then
             Exit Sub
@@ -413,7 +400,6 @@ Partial Public Class frmKinGUIIResultViewer
         RFiles.Reverse()
 
         For Each Line In RFiles
-            arr = {}
 
             If Line = RFiles.First And sec = False Then
                 ' At the first file that fails, the list is cleared and the remaining files are

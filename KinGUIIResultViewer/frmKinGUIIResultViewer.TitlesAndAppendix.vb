@@ -22,14 +22,12 @@ Partial Public Class frmKinGUIIResultViewer
     Private Sub GraphTitlesChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtResidualsYAxis.TextChanged, txtResidualsXAxis.TextChanged, txtResidualsTitle.TextChanged, txtFitYAxis.TextChanged, txtFitTitle.TextChanged, txtFitXAxis.TextChanged
         ' Runs on every keystroke in any of the six boxes and rebuilds the whole appendix each
         ' time. Both panes must be set before any of these boxes change.
-        Dim GraphPaneFit As GraphPane = myPaneFit
-        Dim GraphPaneResidue As GraphPane = myPaneResidue
-        GraphPaneFit.Title.Text = txtFitTitle.Text  'Change pane titles
-        GraphPaneFit.YAxis.Title.Text = txtFitYAxis.Text
-        GraphPaneFit.XAxis.Title.Text = txtFitXAxis.Text
-        GraphPaneResidue.Title.Text = txtResidualsTitle.Text
-        GraphPaneResidue.YAxis.Title.Text = txtResidualsYAxis.Text
-        GraphPaneResidue.XAxis.Title.Text = txtResidualsXAxis.Text
+        myPaneFit.Title.Text = txtFitTitle.Text  'Change pane titles
+        myPaneFit.YAxis.Title.Text = txtFitYAxis.Text
+        myPaneFit.XAxis.Title.Text = txtFitXAxis.Text
+        myPaneResidue.Title.Text = txtResidualsTitle.Text
+        myPaneResidue.YAxis.Title.Text = txtResidualsYAxis.Text
+        myPaneResidue.XAxis.Title.Text = txtResidualsXAxis.Text
         ' Title text size affects axis layout, so the axes are recalculated.
         zedPlot.AxisChange() ' Tell ZedGraph to recalculate the axes since the title changed
         zedResidues.AxisChange() ' Tell ZedGraph to recalculate the axes since the title changed

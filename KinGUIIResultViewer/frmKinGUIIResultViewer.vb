@@ -33,10 +33,6 @@ Partial Public Class frmKinGUIIResultViewer
     Public ProjectName As String
     Public TrialName As String
     Public WorkingDir As String
-    ''' <summary>
-    ''' Dim at class level makes this field Private, unlike the Public fields around it.
-    ''' </summary>
-    Dim _getDetailedOUT_MeasVSPred As Object
     Public myCaller As KinGUIIResultViewer.frmStart
     Public VersionNumber As String
 

@@ -21,11 +21,9 @@ Partial Public Class frmPathWay
             .Multiselect = False
             .Filter = "R-Script files (*.r)|*.r|All files (*.*)|*.*"
             Dim TempArray As String() = New String() {}
-            Dim Targets$ = ""
 
             Dim DependenciesArray As String() = New String() {}
             Dim DependenciesList As New List(Of String)
-            Dim KD As List(Of String) = New List(Of String)
             Dim PathWayList As List(Of String) = New List(Of String)
 
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -59,9 +57,7 @@ Partial Public Class frmPathWay
                 PathWayList = getChapter(TempArray, "Estimated disappearance times:", 2)
                 CmpName = ""
                 Dim LastDT50$ = ""
-                Dim LastDT90$ = ""
-                Dim tempS As String() = New String() {}
-                Dim TempCmp As New KinGUIICompartment
+                Dim TempCmp As KinGUIICompartment
                 Dim LastCmp As New KinGUIICompartment
 
                 For Each element In PathWayList
@@ -123,7 +119,6 @@ Partial Public Class frmPathWay
                                     Where control.Connected AndAlso control.CompartmentName = FromCmpName _
                                     Order By control.PathwayPosition Ascending _
                                     Select control
-                                    TempCmp = New KinGUIICompartment
                                     TempCmp = DestinationCompartment.First
 
                                     For i = 0 To TempCmp.MetaboliteFFArray.Count - 1

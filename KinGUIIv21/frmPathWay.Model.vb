@@ -21,8 +21,6 @@ Partial Public Class frmPathWay
     Private Sub checkPaths()
         Dim dirPath As String = ""
         Dim directories() As String = {}
-        Dim dirSelection As New FolderBrowserDialog
-        Dim msg As String = ""
         Dim messages As New List(Of String)
         If isNetworkDeployed Then
         Else
@@ -121,7 +119,7 @@ Partial Public Class frmPathWay
     End Function
     Private Sub loadKinGUIIModel()
         Dim loadKinGUII As New OpenFileDialog
-        Dim loadKinGUII2 As New KinGUIIXMLInfo
+        Dim loadKinGUII2 As KinGUIIXMLInfo
         With loadKinGUII
             .Reset()
             .AutoUpgradeEnabled = True
@@ -162,7 +160,6 @@ Partial Public Class frmPathWay
             Exit Sub
         End Try
         MySettings = loadKinGUII2.Settings
-        Dim msg As String = ""
     End Sub
 
     Private Sub resetPathway()
@@ -180,7 +177,7 @@ Partial Public Class frmPathWay
         End Try
     End Sub
     Private Sub Compartment_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmpA0.Click, CmpA1.Click, CmpB1.Click, CmpC1.Click, CmpD1.Click, CmpA2.Click, CmpA3.Click, CmpB2.Click, CmpB3.Click, CmpC2.Click, CmpC3.Click, CmpD2.Click, CmpD3.Click
-        Dim model As New KinGUIICompartment
+        Dim model As KinGUIICompartment
         ' This cast assumes every handled sender is a KinGUIICompartment, as listed in Handles.
         model = CType(sender, KinGUIICompartment)
         Try
@@ -241,7 +238,7 @@ Partial Public Class frmPathWay
         End Try
     End Sub
     Private Sub tsmiSwitchView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmiSwitchView.Click
-        Dim tsmi As New ToolStripMenuItem
+        Dim tsmi As ToolStripMenuItem
         tsmi = CType(sender, ToolStripMenuItem)
         ' The menu caption is the only record of the toggle state. Under Option Compare Text the
         ' match ignores case. Any other caption goes to Case Else, so changing the item text

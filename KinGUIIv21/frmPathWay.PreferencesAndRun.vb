@@ -251,7 +251,6 @@ Partial Public Class frmPathWay
             Exit Sub
         End Try
         Dim robInfo As New System.Diagnostics.ProcessStartInfo
-        rob = New Process
 
         'Runs R-Scripts
         With robInfo

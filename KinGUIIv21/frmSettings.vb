@@ -109,7 +109,6 @@ Public Class frmSettings
     End Sub
 
     Private Sub PGridSettings_PropertyValueChanged(ByVal s As Object, ByVal e As PropertyValueChangedEventArgs) Handles PGridSettings.PropertyValueChanged
-        Dim a As String = e.ChangedItem.Label
         ' These labels must match the ones given in initSystemPaths, or the change is not copied.
         Select Case e.ChangedItem.Label
             Case "Path to R"

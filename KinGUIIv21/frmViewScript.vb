@@ -63,9 +63,9 @@ Public Class frmViewScript
 
         Dim Pathway As IEnumerable(Of KinGUIICompartment) '! Holds all connected compartments, ordered by pathway position
         Dim ConnectedCompartments As New List(Of KinGUIICompartment) '! Holds all connected KinGUIIcompartments only
-        Dim RelevantKinGUIICompartment As New KinGUIICompartment '! Holds the starting KinGUIICompartment
+        Dim RelevantKinGUIICompartment As KinGUIICompartment '! Holds the starting KinGUIICompartment
         Dim RelevantKinGUIICompartments As IEnumerable(Of KinGUIICompartment) '! Just a temporary var
-        Dim FirstSFO As String = "", TimeFinal As String = ""
+        Dim TimeFinal As String = ""
         Dim DatasetConstaints As New List(Of String)
         Dim FirstSFOindex As Integer = 0 '     Index of first SFO
 
@@ -463,7 +463,7 @@ Public Class frmViewScript
     End Sub
 
     Private Sub Copy2Clp_Click(sender As Object, e As EventArgs) Handles rtfDFOP.MouseDown, rtfFOMC.MouseDown, rtfHS.MouseDown, rtfSFO.MouseDown
-        Dim SentFrom As New RichTextBox
+        Dim SentFrom As RichTextBox
         SentFrom = sender
         ' The cast holds because only MouseDown events are handled; buttons other than the right
         ' one do nothing.
