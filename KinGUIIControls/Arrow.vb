@@ -164,7 +164,7 @@ Public MustInherit Class Arrow
             Then myPoint.Y = Me.Size.Height - Offset
             ' Math.Round rounds halves to even, so height 25 gives 12 and height 27 gives 14.
             If Direction = eArrowDirection.MidLeft_to_MidRight OrElse _
-            Direction = eArrowDirection.MidRight_to_MidLeft Then myPoint.Y = CInt(Math.Round(CDbl(Me.Size.Height / 2), 0))
+            Direction = eArrowDirection.MidRight_to_MidLeft Then myPoint.Y = CInt(Math.Round(Me.Size.Height / 2, 0))
 
             If Direction = eArrowDirection.UpLeft_to_DownRight OrElse _
             Direction = eArrowDirection.MidLeft_to_MidRight OrElse _
@@ -174,7 +174,7 @@ Public MustInherit Class Arrow
             Direction = eArrowDirection.DownRight_to_UpLeft _
             Then myPoint.X = Me.Size.Width - Offset
             If Direction = eArrowDirection.UpMid_to_DownMid OrElse _
-            Direction = eArrowDirection.DownMid_to_UpMid Then myPoint.X = CInt(Math.Round(CDbl(Me.Size.Width / 2), 0))
+            Direction = eArrowDirection.DownMid_to_UpMid Then myPoint.X = CInt(Math.Round(Me.Size.Width / 2, 0))
             m_StartPoint = myPoint
             Return m_StartPoint
         End Get
@@ -194,7 +194,7 @@ Public MustInherit Class Arrow
             Direction = eArrowDirection.UpRight_to_DownLeft _
             Then myPoint.Y = Me.Size.Height - Offset
             If Direction = eArrowDirection.MidLeft_to_MidRight OrElse _
-            Direction = eArrowDirection.MidRight_to_MidLeft Then myPoint.Y = CInt(Math.Round(CDbl(Me.Size.Height / 2), 0))
+            Direction = eArrowDirection.MidRight_to_MidLeft Then myPoint.Y = CInt(Math.Round(Me.Size.Height / 2, 0))
 
             If Direction = eArrowDirection.UpLeft_to_DownRight OrElse _
             Direction = eArrowDirection.MidLeft_to_MidRight OrElse _
@@ -204,7 +204,7 @@ Public MustInherit Class Arrow
             Direction = eArrowDirection.DownRight_to_UpLeft _
             Then myPoint.X = 0 + Offset
             If Direction = eArrowDirection.UpMid_to_DownMid OrElse _
-            Direction = eArrowDirection.DownMid_to_UpMid Then myPoint.X = CInt(Math.Round(CDbl(Me.Size.Width / 2), 0))
+            Direction = eArrowDirection.DownMid_to_UpMid Then myPoint.X = CInt(Math.Round(Me.Size.Width / 2, 0))
             m_StartPoint = myPoint
             Return m_StartPoint
         End Get

@@ -354,7 +354,7 @@ Public Class KinGUIICompartment
         Try
             ' A missing CompartmentResidueData, or any failure in its ScriptOut, ends up as the
             ' "No residue data!" line.
-            scriptout.AddRange(CompartmentResidueData.ScriptOut.ToArray)
+            scriptout.AddRange(CompartmentResidueData.ScriptOut)
         Catch ex As Exception
             scriptout.Add("No residue data!")
         End Try
@@ -375,7 +375,7 @@ Public Class KinGUIICompartment
             ' Any exception from createScript yields an empty array instead of propagating to the
             ' property grid.
             Try
-                myScript = createScript.ToArray
+                myScript = createScript()
             Catch ex As Exception
             End Try
             Return myScript

@@ -82,7 +82,7 @@ Partial Public Class frmKinGUIIResultViewer
         sparrowFound.AddRange(FixedParameters)
 
         For Each line In sparrowFound
-            lastLine = Replace(line, Chr(9), " ")
+            lastLine = Replace(line, vbTab, " ")
             lastLine = Replace(lastLine, "_to_", "->")
             ' Tabs were turned into spaces above, so the fields split cleanly. Field 0 is the name
             ' and field 1 is the value.

@@ -47,7 +47,7 @@ Partial Public Class frmKinGUIIResultViewer
          ChapterFileContent.Clear()
          ' Keeps only lines containing "[1]" and drops the first of them. If there are none,
          ' RemoveAt throws and the handler ends the whole application.
-         ChapterFileContent.AddRange(Filter(OutputFile.ToArray, "[1]"))
+         ChapterFileContent.AddRange(Filter(OutputFile, "[1]"))
          ChapterFileContent.RemoveAt(0)
             rtfEquations.Text = Replace(Join(ChapterFileContent.ToArray, vbCrLf), "[1]", "")
             ChapterFileContent.Clear()

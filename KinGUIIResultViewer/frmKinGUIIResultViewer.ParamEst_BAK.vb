@@ -33,12 +33,12 @@ Partial Public Class frmKinGUIIResultViewer
                 ' Drops one trailing name per fixed value line, so fixed parameters must come last
                 ' in ParamNames.
                 ParamNames.RemoveAt(ParamNames.Count - 1)  'params at end of file are fixed
-                Replace(FixedVal.Item(j), ChrW(9), "")
+                Replace(FixedVal.Item(j), vbTab, "")
             Next
 
         End If
         'find and display equations
-        rtfEquations.Text = Join(Filter(OutputFile.ToArray, "[1]"), VbNewLine)
+        rtfEquations.Text = Join(Filter(OutputFile, "[1]"), VbNewLine)
 
         'now ParamNames and FixedVal should be in same order!
 
@@ -91,7 +91,7 @@ Partial Public Class frmKinGUIIResultViewer
         ' Row i of the optimised-parameter chapter is paired with ParamNames(i), so both must be
         ' in the same order and the chapter needs at least ParamNames.Count lines.
         For i As Integer = 0 To ParamNames.Count - 1
-            FixedVal(i) = Replace(FixedVal(i), ChrW(9), "", , , CompareMethod.Text)
+            FixedVal(i) = Replace(FixedVal(i), vbTab, "", , , CompareMethod.Text)
             ' Joins "< 2e-16" into one token so the word indexes stay fixed.
             FixedVal(i) = Replace(FixedVal.Item(i), "< ", "<", , , CompareMethod.Text)
             CurrentParam = ParamNames(i)

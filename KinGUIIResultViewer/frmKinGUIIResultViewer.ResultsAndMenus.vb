@@ -25,7 +25,7 @@ Partial Public Class frmKinGUIIResultViewer
             ' The model name is the second-to-last space-separated token of the path. For
             ' "C:\fits\Parent DFOP 01.r" that is "DFOP". It is padded to 5 characters so it
             ' matches the Case labels, and Option Compare Text makes the match case-insensitive.
-            myString = Filename.Split(New Char() {CChar(" ")}, StringSplitOptions.RemoveEmptyEntries)
+            myString = Filename.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             Try
                 ' A path with fewer than two tokens gives index -1, which throws here and rejects
                 ' the file.
@@ -98,7 +98,7 @@ Partial Public Class frmKinGUIIResultViewer
                     ' and the rest is split into words, so one word means one algorithm. A missing
                     ' line is silently skipped.
                     myString = Filter(MyForm.OutputFile, "[1] """, True, CompareMethod.Text)
-                    myString = Replace(myString.First, "[1]", "", 1, -1, CompareMethod.Text).Split(New Char() {CChar("""")}, StringSplitOptions.RemoveEmptyEntries)
+                    myString = Replace(myString.First, "[1]", "", 1, -1, CompareMethod.Text).Split(New Char() {""""c}, StringSplitOptions.RemoveEmptyEntries)
                     myString = Join(myString).Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
                     If myString.Count = 1 Then
                         Header.Insert(9, "# Opt. Algorithm  : " & Join(myString, "; "))
@@ -111,7 +111,7 @@ Partial Public Class frmKinGUIIResultViewer
                     myString = Filter(MyForm.OutputFile, "Method: ", True, CompareMethod.Text)
                     ' Only the text after the last colon is kept, together with its leading space,
                     ' since the label has no trailing space.
-                    Header.Insert(9, "# Opt. Method     :" & myString.First.Split(CChar(":")).Last)
+                    Header.Insert(9, "# Opt. Method     :" & myString.First.Split(":"c).Last)
                 Catch ex As Exception
                 End Try
 
@@ -123,7 +123,7 @@ Partial Public Class frmKinGUIIResultViewer
             End Try
 
             'Get comments for header if any
-            If Filter(MyForm.OutputFile.ToArray, "##Comment:", True, CompareMethod.Text).Count <> 0 Then
+            If Filter(MyForm.OutputFile, "##Comment:", True, CompareMethod.Text).Count <> 0 Then
                 ' The loop needs a line equal to "##Comment:" (case aside), while the Filter above
                 ' accepts any line containing it. Without an exact line the index runs off the end
                 ' and the outer Catch ends the load.
@@ -294,7 +294,7 @@ Partial Public Class frmKinGUIIResultViewer
 
                     ' The caption set in showResults ends with the script path, so the
                     ' second-to-last token is again the model name.
-                    myString = Text.Split(New Char() {CChar(" ")}, StringSplitOptions.RemoveEmptyEntries)
+                    myString = Text.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                     Try
                         KineticComp = " (" & myString(myString.Count - 2) & ")"
                     Catch ex As Exception

@@ -142,7 +142,7 @@ Public Class frmViewScript
                 .Add("# Target path     : " & frmStart.Main.MySettings.ProjectSettings.TrialPath)
                 .Add("# Created         : on " & Format(Now, "dd MMM yyyy"))
                 .Add("#                   at " & Format(Now, "HH:mm"))
-                .Add("#                   by " & System.Environment.UserName.ToString & " on " & My.Computer.Name & "(" & System.Environment.ProcessorCount & "CPUs)")
+                .Add("#                   by " & System.Environment.UserName & " on " & My.Computer.Name & "(" & System.Environment.ProcessorCount & "CPUs)")
                 .Add("# KinGUII version : " & My.Application.Info.Version.ToString)
                 .Add("# Comments        : ")
                 For Each line As String In frmStart.Main.MySettings.ProjectSettings.Comments

@@ -140,7 +140,7 @@ Public Class DFOP
          ' If building the script fails, the grid gets an empty array instead of an error.
          Dim rtn As String() = {}
          Try
-            rtn = createScript().ToArray
+            rtn = createScript()
          Catch ex As System.Exception
          End Try
          Return rtn

@@ -98,7 +98,7 @@ Imports ToolBox.Common
             ' The script is always rebuilt from the current parameters. Any exception is
             ' swallowed, so the grid shows an empty array instead of failing.
             Try
-                retval = createScript().ToArray
+                retval = createScript()
             Catch ex As Exception
             End Try
             Return retval
@@ -210,7 +210,7 @@ End Class
         Get
             Dim retval As String() = New String() {}
             Try
-                retval = createScript().ToArray
+                retval = createScript()
             Catch ex As Exception
             End Try
             Return retval

@@ -30,7 +30,7 @@ Public Class KineticParameter
         End Set
     End Property
 
-    <Description("The initial parameter value" & Chr(13) & Chr(10) & "must be => 0 "), Browsable(True), [ReadOnly](False), DisplayName("Initial value")> Public Property InitialValue() As String
+    <Description("The initial parameter value" & vbCrLf & "must be => 0 "), Browsable(True), [ReadOnly](False), DisplayName("Initial value")> Public Property InitialValue() As String
         Get
             Return m_InitialValue
         End Get
@@ -45,12 +45,12 @@ Public Class KineticParameter
                 m_InitialValue = Value
                 RaiseEvent update()
             Catch ex As Exception
-                MsgBox("General Error in 'Initial value' : " & Value & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.Exclamation, "General Error")
+                MsgBox("General Error in 'Initial value' : " & Value & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "General Error")
             End Try
         End Set
     End Property
 
-    <Description("Lower boundary of the parameter" & Chr(13) & Chr(10) & "must be >= 0 "), Browsable(True), [ReadOnly](False), DefaultValue("0.0"), DisplayName("Lower bound")> Public Property LowerBound() As String
+    <Description("Lower boundary of the parameter" & vbCrLf & "must be >= 0 "), Browsable(True), [ReadOnly](False), DefaultValue("0.0"), DisplayName("Lower bound")> Public Property LowerBound() As String
         Get
             Return m_LowerBound
         End Get
@@ -66,12 +66,12 @@ Public Class KineticParameter
                 m_LowerBound = Value
                 RaiseEvent update()
             Catch ex As Exception
-                MsgBox("General Error in 'Lower bound' : " & Value & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.Exclamation, "General Error")
+                MsgBox("General Error in 'Lower bound' : " & Value & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "General Error")
             End Try
         End Set
     End Property
 
-    <Description("Upper boundary of the parameter" & Chr(13) & Chr(10) & "'inf' for infinite, must be > 0 "), Browsable(True), [ReadOnly](False), DefaultValue("inf"), DisplayName("Upper bound")> Public Property UpperBound() As String
+    <Description("Upper boundary of the parameter" & vbCrLf & "'inf' for infinite, must be > 0 "), Browsable(True), [ReadOnly](False), DefaultValue("inf"), DisplayName("Upper bound")> Public Property UpperBound() As String
         Get
             Return m_UpperBound
         End Get
@@ -91,7 +91,7 @@ Public Class KineticParameter
                 m_UpperBound = Value
                 RaiseEvent update()
             Catch ex As Exception
-                MsgBox("General Error in 'Upper bound' : " & Value & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.Exclamation, "General Error")
+                MsgBox("General Error in 'Upper bound' : " & Value & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, "General Error")
             End Try
         End Set
     End Property

@@ -20,7 +20,7 @@ Public Class KineticStdData
     <Browsable(True), XmlIgnore(), [ReadOnly](True)> Public Property Equation As String
 
     Private m_Used As Boolean = False
-    <DisplayName("State variable"), Description("Total amount of chemical" & Chr(13) & Chr(10) & "present at time t=0"), Browsable(False)> Property M0 As KineticParameter
+    <DisplayName("State variable"), Description("Total amount of chemical" & vbCrLf & "present at time t=0"), Browsable(False)> Property M0 As KineticParameter
 
     Sub New()
         M0 = New KineticParameter("100", "M0")

@@ -7,7 +7,7 @@ Imports System.Xml.Serialization
 ''' First-order decay model. The rate constant k is edited directly or through DT50 and DT90, which
 ''' are derived from it and not stored.
 ''' </summary>
-<Description("Single First Order" & Chr(13) & Chr(10) & "M(t)=M0*exp(-k*t)")> Public Class SFO
+<Description("Single First Order" & vbCrLf & "M(t)=M0*exp(-k*t)")> Public Class SFO
     Inherits KineticStdData
     <Browsable(False)> Property RateConstant As KineticParameter
 
@@ -62,7 +62,7 @@ Imports System.Xml.Serialization
 
     Public Overloads Sub add2PGridDetail(ByVal PGrid As PropertyGridEx.PropertyGridEx)
         AddClass2PGrid(RateConstant, PGrid, MyBase.Name, "Rate constant (k)", "in 1/day", True, False, True, eBowserStyle.Expandable)
-        AddClass2PGrid(M0, PGrid, MyBase.Name, "State variable (M0)", "Total amount of chemical" & Chr(13) & Chr(10) & "present at time t=0", True, False, True, eBowserStyle.Expandable)
+        AddClass2PGrid(M0, PGrid, MyBase.Name, "State variable (M0)", "Total amount of chemical" & vbCrLf & "present at time t=0", True, False, True, eBowserStyle.Expandable)
 
         AddProperty2PGrid(Me, "ScriptOut", PGrid, MyBase.Name, "R-Script", "Kinetic fragment of the 'R' script", True, True, True, eBowserStyle.Standard)
         AddProperty2PGrid(Me, "Used", PGrid, MyBase.Name, "Used", "'True' if model is used for optimisation", True, False, True, eBowserStyle.Standard)
@@ -77,7 +77,7 @@ Imports System.Xml.Serialization
             ' Starts empty so a failed build returns no lines instead of Nothing.
             Dim outStr(-1) As String
             Try
-                outStr = createScript().ToArray
+                outStr = createScript()
             Catch ex As Exception
                 MsgBox("Error creating script")
             End Try
