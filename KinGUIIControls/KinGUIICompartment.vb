@@ -147,7 +147,7 @@ Public Class KinGUIICompartment
         Get
             Dim Metabolite As String = ""
             Dim ControlsCmp As IEnumerable(Of KinGUIICompartment) = Nothing
-            Dim Compartments As KinGUIICompartment
+            Dim compartment As KinGUIICompartment
             Dim myForm As Form
             Dim add As Boolean = True
             Dim List As New List(Of MetaboliteFF)
@@ -213,12 +213,12 @@ Public Class KinGUIICompartment
 
                 ' A position with no compartment on the form gets an entry without a name, which
                 ' createScript writes by its position text.
-                Compartments = ControlsCmp.Select(Function(control) control).FirstOrDefault
-                If Compartments Is Nothing Then
+                compartment = ControlsCmp.FirstOrDefault
+                If compartment Is Nothing Then
                     List.Add(New MetaboliteFF([Enum].Parse(GetType(ePosition), Metabolite), ""))
                     Continue For
                 End If
-                List.Add(New MetaboliteFF(Compartments.PathwayPosition, Compartments.CompartmentName))
+                List.Add(New MetaboliteFF(compartment.PathwayPosition, compartment.CompartmentName))
             Next
 
 
@@ -395,7 +395,7 @@ Public Class KinGUIICompartment
         Dim Metabolite As String = ""
 
         Dim FormationFractionItem As MetaboliteFF
-        Dim ControlsCmp As IEnumerable(Of MetaboliteFF) = Nothing
+        Dim matchingFFs As IEnumerable(Of MetaboliteFF) = Nothing
 
         ' No metabolites gives only sink = FALSE; a list holding just Sink gives only sink = TRUE.
         If Comp_Metabolites.Count = 0 Then
@@ -432,11 +432,11 @@ Public Class KinGUIICompartment
                 End If
 
 
-                ControlsCmp = MetaboliteFFArray.OfType(Of MetaboliteFF)().Where(Function(FormationFraction) FormationFraction.MetabolitePosition.ToString = Metabolite AndAlso
+                matchingFFs = MetaboliteFFArray.OfType(Of MetaboliteFF)().Where(Function(FormationFraction) FormationFraction.MetabolitePosition.ToString = Metabolite AndAlso
                                                                                                           FormationFraction.MetabolitePosition <> ePosition.Sink)
 
                 Try
-                    FormationFractionItem = ControlsCmp.Select(Function(FormationFraction) FormationFraction).First
+                    FormationFractionItem = matchingFFs.First
                 Catch ex As Exception
                     Return myLine
                 End Try
@@ -490,7 +490,7 @@ Public Class KinGUIICompartment
             myForm = Parent
             ' Option Compare Text makes this name match case-insensitive, so "Met1" and "MET1"
             ' count as duplicates.
-            ControlsCmp = myForm.Controls.OfType(Of KinGUIICompartment).Where(Function(control) control.CompartmentName = CompartmentName).Select(Function(control) control)
+            ControlsCmp = myForm.Controls.OfType(Of KinGUIICompartment).Where(Function(control) control.CompartmentName = CompartmentName)
             If Not ControlsCmp.Count = 0 Then
                 ' Only the first match is checked. "" is returned when that match is at this same
                 ' position, when no name matches, when the name is empty, or when Parent is not a

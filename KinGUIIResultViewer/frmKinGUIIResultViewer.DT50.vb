@@ -18,8 +18,8 @@ Partial Public Class frmKinGUIIResultViewer
 
       Dim detOutStd As New List(Of String)
 
-      Dim FirstValueRow As New System.Collections.Generic.List(Of String)
-      Dim SecondValueRow As New System.Collections.Generic.List(Of String)
+      Dim disappearanceTimes As New System.Collections.Generic.List(Of String)
+      Dim optimisedParameters As New System.Collections.Generic.List(Of String)
 
       Dim ResultRow As String() = {}
       Dim ResultValues As String() = {}
@@ -45,16 +45,16 @@ Partial Public Class frmKinGUIIResultViewer
       detOutStd.Add("".PadLeft(MaxLen + 3) & ParameterRow)
 
       FixedParams = getChapter(OutputFile, "Fixed parameter values:", 2, "")
-      FirstValueRow = getChapter(OutputFile, "Estimated disappearance times:", 2, "")
-      SecondValueRow = getChapter(OutputFile, "Optimised parameters:", 2, "")
+      disappearanceTimes = getChapter(OutputFile, "Estimated disappearance times:", 2, "")
+      optimisedParameters = getChapter(OutputFile, "Optimised parameters:", 2, "")
 
       Dim i As Integer = 0
 
-      For i = 0 To FirstValueRow.Count - 1    'Reads every line of the "Estimated disappearance times:" chapter and splits it in to a String array
+      For i = 0 To disappearanceTimes.Count - 1    'Reads every line of the "Estimated disappearance times:" chapter and splits it in to a String array
          ' Expected tokens are the compartment name, DT50, DT90 and model name. A line with fewer
          ' than four tokens makes ResultRow(3) throw, which reaches the outer catch and ends the
          ' program.
-         ResultRow = FirstValueRow(i).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+         ResultRow = disappearanceTimes(i).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
 
          Try  'Tries to set the values of the tables to the values from the result file, or to the mean values in case of replicates
 
@@ -66,7 +66,7 @@ Partial Public Class frmKinGUIIResultViewer
 
                      ' Filter keeps every line that contains the text anywhere, not only at the
                      ' start. Only the first match is used.
-                     ResultValues = Filter(SecondValueRow.ToArray, "k_" & ResultRow(0), True)
+                     ResultValues = Filter(optimisedParameters.ToArray, "k_" & ResultRow(0), True)
 
                      ' With no matching line, ResultValues stays empty, and ResultValues(1) below
                      ' throws into the inner catch.
@@ -177,7 +177,7 @@ Partial Public Class frmKinGUIIResultViewer
                         Next
 
                         If Fixed_k = False Then
-                           ResultValues = Filter(SecondValueRow.ToArray, "k1_" & ResultRow(0), True)
+                           ResultValues = Filter(optimisedParameters.ToArray, "k1_" & ResultRow(0), True)
                            ResultValues = First(ResultValues).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                         End If
 
@@ -197,7 +197,7 @@ Partial Public Class frmKinGUIIResultViewer
 
 
                         If Fixed_k = False Then
-                           ResultValues = Filter(SecondValueRow.ToArray, "k2_" & ResultRow(0), True)
+                           ResultValues = Filter(optimisedParameters.ToArray, "k2_" & ResultRow(0), True)
                            ResultValues = First(ResultValues).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                         End If
 
@@ -220,7 +220,7 @@ Partial Public Class frmKinGUIIResultViewer
                            If tmpPhrase = "k1 : " Then
                               ResultValues = {"", DFOP_k1 & ", fixed"}
                            Else
-                              ResultValues = Filter(SecondValueRow.ToArray, "k1_" & ResultRow(0), True)
+                              ResultValues = Filter(optimisedParameters.ToArray, "k1_" & ResultRow(0), True)
                               ResultValues = First(ResultValues).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                            End If
 
@@ -232,7 +232,7 @@ Partial Public Class frmKinGUIIResultViewer
                            If tmpPhrase = "k2 : " Then
                               ResultValues = {"", DFOP_k2 & ", fixed"}
                            Else
-                              ResultValues = Filter(SecondValueRow.ToArray, "k2_" & ResultRow(0), True)
+                              ResultValues = Filter(optimisedParameters.ToArray, "k2_" & ResultRow(0), True)
                               ResultValues = First(ResultValues).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                            End If
 
@@ -307,7 +307,7 @@ Partial Public Class frmKinGUIIResultViewer
                         Next
 
                         If Fixed_k = False Then
-                           ResultValues = Filter(SecondValueRow.ToArray, "k1_" & ResultRow(0), True)
+                           ResultValues = Filter(optimisedParameters.ToArray, "k1_" & ResultRow(0), True)
                            ResultValues = First(ResultValues).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                         End If
 
@@ -327,7 +327,7 @@ Partial Public Class frmKinGUIIResultViewer
 
 
                         If Fixed_k = False Then
-                           ResultValues = Filter(SecondValueRow.ToArray, "k2_" & ResultRow(0), True)
+                           ResultValues = Filter(optimisedParameters.ToArray, "k2_" & ResultRow(0), True)
                            ResultValues = First(ResultValues).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                         End If
 
@@ -346,7 +346,7 @@ Partial Public Class frmKinGUIIResultViewer
                            If tmpPhrase = "k1 : " Then
                               ResultValues = {"", DFOP_k1 & ", fixed"}
                            Else
-                              ResultValues = Filter(SecondValueRow.ToArray, "k1_" & ResultRow(0), True)
+                              ResultValues = Filter(optimisedParameters.ToArray, "k1_" & ResultRow(0), True)
                               ResultValues = First(ResultValues).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                            End If
 
@@ -356,7 +356,7 @@ Partial Public Class frmKinGUIIResultViewer
                            If tmpPhrase = "k2 : " Then
                               ResultValues = {"", DFOP_k2 & ", fixed"}
                            Else
-                              ResultValues = Filter(SecondValueRow.ToArray, "k2_" & ResultRow(0), True)
+                              ResultValues = Filter(optimisedParameters.ToArray, "k2_" & ResultRow(0), True)
                               ResultValues = First(ResultValues).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
                            End If
 
@@ -417,7 +417,7 @@ Partial Public Class frmKinGUIIResultViewer
 
                   Try 'Similar to the DFOP
 
-                     FomcLine = FirstValueRow(i)
+                     FomcLine = disappearanceTimes(i)
                      ResultValues = FomcLine.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
 
                      Try
@@ -433,7 +433,7 @@ Partial Public Class frmKinGUIIResultViewer
                            End If
                         Next
                         If Fixed_k = False Then
-                           FomcLine = First(Filter(SecondValueRow.ToArray, "alpha_" & First(ResultValues), True))
+                           FomcLine = First(Filter(optimisedParameters.ToArray, "alpha_" & First(ResultValues), True))
                            alpha = Double.Parse(FomcLine.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(1))
                         End If
 
@@ -447,7 +447,7 @@ Partial Public Class frmKinGUIIResultViewer
                         Next
 
                         If Fixed_k = False Then
-                           FomcLine = First(Filter(SecondValueRow.ToArray, "beta_" & First(ResultValues), True))
+                           FomcLine = First(Filter(optimisedParameters.ToArray, "beta_" & First(ResultValues), True))
                            beta = Double.Parse(FomcLine.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)(1))
                         Else
                            tmpPhrase = "beta : fixed to " & beta & " "

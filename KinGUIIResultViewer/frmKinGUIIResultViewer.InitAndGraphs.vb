@@ -186,7 +186,7 @@ Partial Public Class frmKinGUIIResultViewer
 
     Sub getPredictedAndResidualPoints(ByVal OutputFile() As String)
         Dim raw As New List(Of String)
-        Dim buffy As String = ""
+        Dim currentCompound As String = ""
         Dim tok() As String = New String(-1) {}
         Dim tok2() As String = New String() {}
         Dim Compound = ""
@@ -215,12 +215,12 @@ Partial Public Class frmKinGUIIResultViewer
         ' item and curve order. Every row needs at least two tokens, or the split index throws.
         Do Until raw.Count = 0
             tok = (raw.First).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-            buffy = tok(1)
+            currentCompound = tok(1)
             listcopy.Clear()
             GraphListHelper.Clear()
 
             For Each item As String In raw
-                If Trim(item.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)(1)) = Trim(buffy) Then
+                If Trim(item.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)(1)) = Trim(currentCompound) Then
                     listcopy.Add(item)
                 Else
                     GraphListHelper.Add(item)

@@ -16,7 +16,7 @@ Partial Public Class frmKinGUIIResultViewer
     ''' </summary>
     Private Function getDetailedOUT_InitialValues(ByVal OutputFile() As String) As List(Of String)
         Dim rtnList As New List(Of String)
-        Dim sparrowFound As New List(Of String)
+        Dim chapterLines As New List(Of String)
         Dim tmpFF As New List(Of String)
         Dim FixedParameters As New List(Of String)
         Dim lastFF As String
@@ -45,7 +45,7 @@ Partial Public Class frmKinGUIIResultViewer
             .Add("")
         End With
 
-        sparrowFound = getChapter(OutputFile, "Starting values for optimised parameters:", 2, "")
+        chapterLines = getChapter(OutputFile, "Starting values for optimised parameters:", 2, "")
         FixedParameters.AddRange(getChapter(OutputFile, "Fixed parameter values:", 2, ""))
         lastFF = ""
 
@@ -68,20 +68,20 @@ Partial Public Class frmKinGUIIResultViewer
             End If
 
             tmpFF.Clear()
-            For sp As Integer = 0 To sparrowFound.Count - 1
+            For sp As Integer = 0 To chapterLines.Count - 1
                 ' This is a prefix match, so any starting-value line whose name begins with lastFF
                 ' is removed.
-                If Not sparrowFound(sp).StartsWith(lastFF) Then tmpFF.Add(sparrowFound(sp))
+                If Not chapterLines(sp).StartsWith(lastFF) Then tmpFF.Add(chapterLines(sp))
             Next
-            sparrowFound.Clear()
-            sparrowFound.AddRange(tmpFF)
+            chapterLines.Clear()
+            chapterLines.AddRange(tmpFF)
         Next
 
 
         ' Fixed parameters are appended after the optimised ones, so they are always listed last.
-        sparrowFound.AddRange(FixedParameters)
+        chapterLines.AddRange(FixedParameters)
 
-        For Each line In sparrowFound
+        For Each line In chapterLines
             lastLine = Replace(line, vbTab, " ")
             lastLine = Replace(lastLine, "_to_", "->")
             ' Tabs were turned into spaces above, so the fields split cleanly. Field 0 is the name
@@ -151,16 +151,16 @@ Partial Public Class frmKinGUIIResultViewer
 #Region " model messages "
 
         Try
-            sparrowFound = getChapter(OutputFile, "Warning: One or more compartments without sink. " & _
+            chapterLines = getChapter(OutputFile, "Warning: One or more compartments without sink. " & _
                                 "Parameters fixed by KinGUII.", 0, "")
-            If Not sparrowFound.Count = 0 Then
-                sparrowFound(0) = " " & sparrowFound(0)
+            If Not chapterLines.Count = 0 Then
+                chapterLines(0) = " " & chapterLines(0)
                 rtnList.Add("")
-                rtnList.AddRange(sparrowFound)
+                rtnList.AddRange(chapterLines)
             End If
-            sparrowFound = getChapter(OutputFile, "Model Message:", 1, "")
-            If Not sparrowFound.Count = 0 Then
-                For Each line In sparrowFound
+            chapterLines = getChapter(OutputFile, "Model Message:", 1, "")
+            If Not chapterLines.Count = 0 Then
+                For Each line In chapterLines
                     ' Strips a leading "[1] " and all double quotes from each message line.
                     rtnList.Add(" " & Replace(Replace(line, "[1] ", ""), """", ""))
                 Next
@@ -185,16 +185,16 @@ Partial Public Class frmKinGUIIResultViewer
         Dim AFit As New List(Of String)
         Dim ChiSigma As String
         Dim Chi2SigmaRow As String
-        Dim lastName As String = ""
+        Dim compartmentRow As String = ""
         Dim ChiOfFit As String = ""
         Dim HelpArray As String()
-        Dim cut As String = ""
+        Dim noChi2Note As String = ""
         ' Column width is 12.
-        Dim i As Integer = "123456789012".Length()
+        Dim columnWidth As Integer = "123456789012".Length()
         Dim row As Integer
         Dim nDatasets As String = ""
         Dim Parameters As String = ""
-        Dim lf As Boolean
+        Dim hasNaN As Boolean
 
 
         ParameterRow = ""
@@ -213,38 +213,38 @@ Partial Public Class frmKinGUIIResultViewer
         dgvSummary.Rows.Add(ErrorLevels.Count - 1)
 
         With rtnList
-            lastName = "                        ".PadLeft(MaxLen)
+            compartmentRow = "                        ".PadLeft(MaxLen)
             nDatasets = ""
             Parameters = ""
             Dim DoF As String = ""
             ChiOfFit = ""
             ChiSigma = ""
             Chi2SigmaRow = ""
-            cut = "* Degrees of freedom <= 0, therefore no Chi2 error can be calculated "
-            lf = False
+            noChi2Note = "* Degrees of freedom <= 0, therefore no Chi2 error can be calculated "
+            hasNaN = False
             ' Row 0 is read after the loop for the "All" column. Its fields sit one position
             ' further right than in compartment rows.
             For row = 1 To ErrorLevels.Count - 1
                 If ErrorLevels.Item(row).Contains("NaN") Then
-                    lf = True
-                    ' The asterisk ties the NaN value to the footnote in cut, which is only
-                    ' printed when lf is set.
+                    hasNaN = True
+                    ' The asterisk ties the NaN value to the footnote in noChi2Note, which is only
+                    ' printed when hasNaN is set.
                     ErrorLevels.Item(row) = Replace(ErrorLevels.Item(row), "NaN", "*NaN")
                 End If
                 HelpArray = ErrorLevels.Item(row).Split(New Char() {" "c}, _
                                                 StringSplitOptions.RemoveEmptyEntries)
-                lastName += HelpArray.First.PadLeft(i)
+                compartmentRow += HelpArray.First.PadLeft(columnWidth)
                 ' Add detected compartment to datagridview
                 dgvSummary.Rows(row - 1).Cells(dgvCompartment.Name).Value = Trim(HelpArray.First)
 
                 ' collect parameters for multiple SFO fit warnings 
-                ParameterRow += HelpArray.First.PadLeft(i)
-                Parameters += HelpArray(2).PadLeft(i)
-                DoF += HelpArray(3).PadLeft(i)
+                ParameterRow += HelpArray.First.PadLeft(columnWidth)
+                Parameters += HelpArray(2).PadLeft(columnWidth)
+                DoF += HelpArray(3).PadLeft(columnWidth)
                 ' Data set count is parameters plus degrees of freedom, for example 3 + 7 = 10.
                 ' Integer.Parse throws if either field is not an integer.
-                nDatasets += (Integer.Parse(HelpArray(2)) + Integer.Parse(HelpArray(3))).ToString.PadLeft(i)
-                ChiOfFit += HelpArray(1).PadLeft(i)
+                nDatasets += (Integer.Parse(HelpArray(2)) + Integer.Parse(HelpArray(3))).ToString.PadLeft(columnWidth)
+                ChiOfFit += HelpArray(1).PadLeft(columnWidth)
                 ' Add chi2 err% to datagridview
                 dgvSummary.Rows(row - 1).Cells(dgvChi2.Name).Value = Trim(HelpArray(1))
 
@@ -253,34 +253,34 @@ Partial Public Class frmKinGUIIResultViewer
                 HelpArray = AFit(row).Split(New Char() {" "c}, _
                                                 StringSplitOptions.RemoveEmptyEntries)
 
-                ChiSigma += HelpArray(2).PadLeft(i)
-                Chi2SigmaRow += HelpArray(1).PadLeft(i)
+                ChiSigma += HelpArray(2).PadLeft(columnWidth)
+                Chi2SigmaRow += HelpArray(1).PadLeft(columnWidth)
 
             Next
-            lastName += "All".PadLeft(i)
+            compartmentRow += "All".PadLeft(columnWidth)
             HelpArray = ErrorLevels.First.Split(New Char() {" "c}, _
                 StringSplitOptions.RemoveEmptyEntries)
-            nDatasets += (Integer.Parse(HelpArray(3)) + Integer.Parse(HelpArray(4))).ToString.PadLeft(i)
-            Parameters += HelpArray(3).PadLeft(i)
-            DoF += HelpArray(4).PadLeft(i)
-            ChiOfFit += HelpArray(2).PadLeft(i)
+            nDatasets += (Integer.Parse(HelpArray(3)) + Integer.Parse(HelpArray(4))).ToString.PadLeft(columnWidth)
+            Parameters += HelpArray(3).PadLeft(columnWidth)
+            DoF += HelpArray(4).PadLeft(columnWidth)
+            ChiOfFit += HelpArray(2).PadLeft(columnWidth)
             ' rmse and chi2sigma
             HelpArray = AFit.First.Split(New Char() {" "c}, _
                 StringSplitOptions.RemoveEmptyEntries)
 
-            ChiSigma += HelpArray(3).PadLeft(i)
-            Chi2SigmaRow += HelpArray(2).PadLeft(i)
+            ChiSigma += HelpArray(3).PadLeft(columnWidth)
+            Chi2SigmaRow += HelpArray(2).PadLeft(columnWidth)
 
             ' stdOut gets only the section header, the compartment row and the Chi2Err% row, not
             ' the full table.
             stdOut.AddRange(rtnList)
-            .Add(lastName)
-            stdOut.Add("" & lastName)
+            .Add(compartmentRow)
+            stdOut.Add("" & compartmentRow)
             .Add("  Number of data sets : ".PadLeft(MaxLen) & nDatasets)
             .Add(" Number of parameters : ".PadLeft(MaxLen) & Parameters)
             .Add("   Degrees of Freedom : ".PadLeft(MaxLen) & DoF)
             .Add(" ")
-            .Add(lastName)
+            .Add(compartmentRow)
             .Add("                 RMSE : ".PadLeft(MaxLen) & ChiSigma)
             .Add("            Chi2Sigma : ".PadLeft(MaxLen) & Chi2SigmaRow)
             .Add("             Chi2Err% : ".PadLeft(MaxLen) & ChiOfFit)
@@ -290,11 +290,11 @@ Partial Public Class frmKinGUIIResultViewer
             ' Records the index of the blank line after Chi2Err% in stdOut.
             SFOLine = stdOut.Count - 1
             .Add("")
-            If lf Then
+            If hasNaN Then
                 stdOut.Add("")
-                stdOut.Add(cut)
+                stdOut.Add(noChi2Note)
                 stdOut.Add("")
-                .Add(cut)
+                .Add(noChi2Note)
                 .Add("")
             End If
 

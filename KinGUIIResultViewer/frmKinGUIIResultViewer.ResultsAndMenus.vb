@@ -13,10 +13,10 @@ Partial Public Class frmKinGUIIResultViewer
     ''' </summary>
     Public Function showResults(ByVal MyForm As frmKinGUIIResultViewer, ByVal Filename As String) As Boolean
         Dim mycaption As String = ""
-        Dim TEST As String = ""
+        Dim modelLabel As String = ""
         Dim myString() As String = New String() {}
         Dim myColor As Color = Nothing
-        Dim tabindex As Integer = 0
+        Dim lineIndex As Integer = 0
 
         Header.Clear()
         Try
@@ -29,13 +29,13 @@ Partial Public Class frmKinGUIIResultViewer
             Try
                 ' A path with fewer than two tokens gives index -1, which throws here and rejects
                 ' the file.
-                TEST = myString(myString.Count - 2).PadRight(5)
+                modelLabel = myString(myString.Count - 2).PadRight(5)
             Catch ex As Exception
                 MsgBox("Can't parse filename '" & Filename & "'", MsgBoxStyle.Exclamation)
                 Return False
             End Try
             ' An unknown model leaves myColor as Nothing for the overview curves.
-            Select Case TEST
+            Select Case modelLabel
                 Case "SFO  "
                     myColor = Color.Black
                 Case "DFOP "
@@ -45,9 +45,9 @@ Partial Public Class frmKinGUIIResultViewer
                 Case "FOMC "
                     myColor = Color.Green
             End Select
-            ' From here TEST is " (DFOP)" style text, used as the curve label prefix and the
+            ' From here modelLabel is " (DFOP)" style text, used as the curve label prefix and the
             ' overview model column.
-            TEST = " (" & Trim(TEST) & ")"
+            modelLabel = " (" & Trim(modelLabel) & ")"
 
             myString = IO.File.ReadAllLines(Filename)
             ' Files under 10 lines are rejected, which also guarantees the header loop has room to
@@ -127,19 +127,19 @@ Partial Public Class frmKinGUIIResultViewer
                 ' The loop needs a line equal to "##Comment:" (case aside), while the Filter above
                 ' accepts any line containing it. Without an exact line the index runs off the end
                 ' and the outer Catch ends the load.
-                While MyForm.OutputFile(tabindex) <> "##Comment:"
-                    tabindex += 1
+                While MyForm.OutputFile(lineIndex) <> "##Comment:"
+                    lineIndex += 1
                 End While
-                tabindex += 1 'Skip the "##comment:" line
+                lineIndex += 1 'Skip the "##comment:" line
                 ' A comment line of [1] "" means no comment was given, so no comment block is
                 ' added. Otherwise lines are copied up to the first empty line.
-                If MyForm.OutputFile(tabindex) <> "[1] """"" Then
+                If MyForm.OutputFile(lineIndex) <> "[1] """"" Then
                     Header.Add("")
                     Header.Add("# ***********************************************************")
                     Header.Add("#    Run comments ")
-                    While MyForm.OutputFile(tabindex) <> ""  'Find the first emty line (eg. having ""), end of the comments
-                        Header.Add("# " & MyForm.OutputFile(tabindex))
-                        tabindex += 1
+                    While MyForm.OutputFile(lineIndex) <> ""  'Find the first emty line (eg. having ""), end of the comments
+                        Header.Add("# " & MyForm.OutputFile(lineIndex))
+                        lineIndex += 1
                     End While
                     Header.Add("# ***********************************************************")
                 End If
@@ -166,7 +166,7 @@ Partial Public Class frmKinGUIIResultViewer
             ' Curve i is taken from GraphListPredictedCurve(i), so that list must hold one entry
             ' per compound in the same order as the combo box.
             For i = 0 To tscbxShowCompounds.Items.Count - 1
-                ThisItem = frmOverview.myPaneOverview.AddCurve(TEST & tscbxShowCompounds.Items(i).ToString, MyForm.GraphListPredictedCurve(i), myColor)
+                ThisItem = frmOverview.myPaneOverview.AddCurve(modelLabel & tscbxShowCompounds.Items(i).ToString, MyForm.GraphListPredictedCurve(i), myColor)
                 With ThisItem
                     .Symbol.Type = SymbolType.None
                     .Line.IsVisible = True
@@ -184,13 +184,13 @@ Partial Public Class frmKinGUIIResultViewer
                         ' filled. Any missing summary value makes the Catch drop the whole
                         ' overview row.
                         mycaption = MyForm.dgvSummary.Rows(j).Cells(dgvDT50.Name).Value.ToString
-                        .Cells(frmOverview.dgvKinetic.Name).Value = TEST
+                        .Cells(frmOverview.dgvKinetic.Name).Value = modelLabel
                         .Cells(frmOverview.dgvOVCompartment.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvCompartment.Name).Value.ToString
                         .Cells(frmOverview.dgvOVDT50.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvDT50.Name).Value.ToString
                         .Cells(frmOverview.dgvOVChi2.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvChi2.Name).Value.ToString
                         .Cells(frmOverview.dgvOVr2.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvr2.Name).Value.ToString
                         ' FOMC rows get no T-test or rank in the overview.
-                        If Not TEST.ToUpper.Contains("FOMC") Then
+                        If Not modelLabel.ToUpper.Contains("FOMC") Then
                             .Cells(frmOverview.dgvOVT.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvT.Name).Value.ToString
                             .Cells(frmOverview.dgvRank.Name).Value = MyForm.dgvSummary.Rows(j).Cells(dgvRank.Name).Value.ToString
                         End If
@@ -207,8 +207,8 @@ Partial Public Class frmKinGUIIResultViewer
             Exit Function
         End Try
         'Insert the title into the graphs
-        MyForm.myPaneFit.Title.Text = txtFitTitle.Text & vbCr & vbLf & tscbxShowCompounds.Items(0).ToString & TEST
-        MyForm.myPaneResidue.Title.Text = txtResidualsTitle.Text & vbCr & vbLf & tscbxShowCompounds.Items(0).ToString & TEST
+        MyForm.myPaneFit.Title.Text = txtFitTitle.Text & vbCr & vbLf & tscbxShowCompounds.Items(0).ToString & modelLabel
+        MyForm.myPaneResidue.Title.Text = txtResidualsTitle.Text & vbCr & vbLf & tscbxShowCompounds.Items(0).ToString & modelLabel
         MyForm.zedPlot.AxisChange()
         MyForm.zedResidues.AxisChange()
         MyForm.Refresh()

@@ -27,8 +27,8 @@ Partial Public Class frmKinGUIIResultViewer
 
         Dim Correlation As New List(Of String)
         Dim Parameters As New List(Of String)
-        Dim sarr3() As String = {}
-        Dim lineFornatted As String = ""
+        Dim fields() As String = {}
+        Dim lineFormatted As String = ""
         Dim errFlag As Boolean = False
         Dim errorStr As String = "*Hessian not invertible"
 
@@ -54,19 +54,19 @@ Partial Public Class frmKinGUIIResultViewer
 
         'get diagonal summary
         For ii = 1 To Correlation.Count - 1
-            sarr3 = Correlation(ii).Split(New Char() {" "}, StringSplitOptions.RemoveEmptyEntries)  ' Using StringSplitOptions.RemoveEmptyEntries for Compartment 1
-            EF += sarr3(3).PadLeft(("123456789012").Length)
-            Rsq += sarr3(4).PadLeft(("123456789012").Length)
+            fields = Correlation(ii).Split(New Char() {" "}, StringSplitOptions.RemoveEmptyEntries)  ' Using StringSplitOptions.RemoveEmptyEntries for Compartment 1
+            EF += fields(3).PadLeft(("123456789012").Length)
+            Rsq += fields(4).PadLeft(("123456789012").Length)
 
-            Me.dgvSummary.Rows(ii - 1).Cells(dgvr2.Name).Value = Trim(sarr3(4))
+            Me.dgvSummary.Rows(ii - 1).Cells(dgvr2.Name).Value = Trim(fields(4))
         Next
 
         'get the last row of the data
-        sarr3 = Correlation.First.Split(New Char() {" "}, StringSplitOptions.RemoveEmptyEntries)  ' Using StringSplitOptions.RemoveEmptyEntries for Compartment 1
+        fields = Correlation.First.Split(New Char() {" "}, StringSplitOptions.RemoveEmptyEntries)  ' Using StringSplitOptions.RemoveEmptyEntries for Compartment 1
         ' The overall line has one more leading field, so EF and R-square are at indices 4 and 5
         ' here instead of 3 and 4.
-        EF += sarr3(4).PadLeft(("123456789012").Length)
-        Rsq += sarr3(5).PadLeft(("123456789012").Length)
+        EF += fields(4).PadLeft(("123456789012").Length)
+        Rsq += fields(5).PadLeft(("123456789012").Length)
 
         headings.Add(" EF : ".PadLeft(MaxLen + 3) + EF)
         headings.Add(" R-square : ".PadLeft(MaxLen + 3) + Rsq)
@@ -96,8 +96,8 @@ Partial Public Class frmKinGUIIResultViewer
                 ' Splitting on spaces and joining again collapses runs of spaces into single ones.
                 Line = Trim(Replace(Line, " : ", "", , , CompareMethod.Text))
                 ' split each string by spaces and remove the spaces
-                sarr3 = Line.Split(New Char() {" "}, StringSplitOptions.RemoveEmptyEntries)
-                Parameters.Add(Join(sarr3))
+                fields = Line.Split(New Char() {" "}, StringSplitOptions.RemoveEmptyEntries)
+                Parameters.Add(Join(fields))
                 If Parameters.Last.Length > MaxLen Then MaxLen = Parameters.Last.Length
             Next
             ' A minimum of 11 plus the separating space keeps matrix columns at least as wide as
@@ -108,16 +108,16 @@ Partial Public Class frmKinGUIIResultViewer
                 Parameters(ii) = Parameters(ii).PadLeft(MaxLen)
             Next
 
-            lineFornatted = Join(Parameters.ToArray)
-            .Add(" " + "".PadLeft(ParamNames.First.Length) + lineFornatted)
+            lineFormatted = Join(Parameters.ToArray)
+            .Add(" " + "".PadLeft(ParamNames.First.Length) + lineFormatted)
 
             ' Correlation needs at least one line per parameter name. Field 0 of each line is its
             ' row label, which is replaced by the name from ParamNames.
             For ii = 0 To ParamNames.Count - 1
-                sarr3 = Correlation(ii).Split(New Char() {" "}, StringSplitOptions.RemoveEmptyEntries)
+                fields = Correlation(ii).Split(New Char() {" "}, StringSplitOptions.RemoveEmptyEntries)
                 tmp = ""
-                For j = 1 To sarr3.Length - 1
-                    tmp += sarr3(j).PadLeft(MaxLen + 1)
+                For j = 1 To fields.Length - 1
+                    tmp += fields(j).PadLeft(MaxLen + 1)
                 Next
                 .Add(ParamNames.Item(ii) + tmp)
             Next
@@ -147,7 +147,7 @@ Partial Public Class frmKinGUIIResultViewer
         Dim data As New List(Of String)
         Dim statistics As New List(Of String)
         Dim arr() As String = {}
-        Dim sss As String = ""
+        Dim dataLine As String = ""
         Dim tmp As String = ""
         Dim col1 As String = ""
 
@@ -169,7 +169,7 @@ Partial Public Class frmKinGUIIResultViewer
 
         data = getChapter(OutputFile, "Data:", 1)
 
-        sss = data.First
+        dataLine = data.First
 
         statistics = getChapter(OutputFile, "Additional Statistics:", 3)
         If statistics.Count > 2 Then
@@ -181,11 +181,11 @@ Partial Public Class frmKinGUIIResultViewer
         End If
 
         ' get the locations of the columns
-        time = InStr(sss, "time", CompareMethod.Text) + "time".Length - 1
-        var = InStr(sss, "variable", CompareMethod.Text) + "variable".Length
-        obs = InStr(sss, "observed", CompareMethod.Text) + "observed".Length
-        pred = InStr(sss, "predicted", CompareMethod.Text) + "predicted".Length
-        res = InStr(sss, "residual", CompareMethod.Text) + "residual".Length
+        time = InStr(dataLine, "time", CompareMethod.Text) + "time".Length - 1
+        var = InStr(dataLine, "variable", CompareMethod.Text) + "variable".Length
+        obs = InStr(dataLine, "observed", CompareMethod.Text) + "observed".Length
+        pred = InStr(dataLine, "predicted", CompareMethod.Text) + "predicted".Length
+        res = InStr(dataLine, "residual", CompareMethod.Text) + "residual".Length
 
         ChapList.Add("".PadLeft(time))
 
@@ -239,14 +239,14 @@ Partial Public Class frmKinGUIIResultViewer
                     ChapList(0) = ChapList(0) + " " + ("Compartment " + arr(1)).PadRight(col1.Length)
 
                 End If
-                sss = ChapList2(jj).Substring(var, obs - var)
-                sss += ChapList2(jj).Substring(obs, pred - obs)
-                sss += ChapList2(jj).Substring(pred, res - pred - 1)
+                dataLine = ChapList2(jj).Substring(var, obs - var)
+                dataLine += ChapList2(jj).Substring(obs, pred - obs)
+                dataLine += ChapList2(jj).Substring(pred, res - pred - 1)
 
                 ' Row jj of each compartment joins row jj of the first one. A compartment with
                 ' more rows than the first gets new rows with its time and blank earlier columns.
                 If jj + 2 = ChapList.Count Then ChapList.Add(ChapList2(jj).Substring(0, time).PadRight(ChapList(1).Length - col1.Length - 1))
-                ChapList(jj + 2) = ChapList(jj + 2) + " " + sss
+                ChapList(jj + 2) = ChapList(jj + 2) + " " + dataLine
 
 
             Next

@@ -20,11 +20,11 @@ Partial Public Class frmPathWay
             .Reset()
             .Multiselect = False
             .Filter = "R-Script files (*.r)|*.r|All files (*.*)|*.*"
-            Dim TempArray As String() = New String() {}
+            Dim resultLines As String() = New String() {}
 
             Dim DependenciesArray As String() = New String() {}
             Dim DependenciesList As New List(Of String)
-            Dim PathWayList As List(Of String) = New List(Of String)
+            Dim disappearanceTimes As List(Of String) = New List(Of String)
 
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' The result file has the script's name with the extension kgo, e.g. fit.r →
@@ -34,7 +34,7 @@ Partial Public Class frmPathWay
                     Exit Sub
                 End If
                 Try
-                    TempArray = File.ReadAllLines(Path.ChangeExtension(.FileName, "kgo"))
+                    resultLines = File.ReadAllLines(Path.ChangeExtension(.FileName, "kgo"))
                 Catch ex As Exception
                     MsgBox("IO Error reading R result file " & .FileName & vbNewLine & ex.Message)
                     Exit Sub
@@ -43,9 +43,9 @@ Partial Public Class frmPathWay
 
             Try
                 Dim CmpName As String
-                ' If the dialog is cancelled, TempArray stays empty, both chapters come back empty
+                ' If the dialog is cancelled, resultLines stays empty, both chapters come back empty
                 ' and no value is changed.
-                DependenciesList = getChapter(TempArray, "Optimised parameters:", 2, "Chi2")
+                DependenciesList = getChapter(resultLines, "Optimised parameters:", 2, "Chi2")
 
                 ' Drops every line containing " sink", so only parameters between named
                 ' compartments or of a kinetic remain.
@@ -54,17 +54,17 @@ Partial Public Class frmPathWay
                 DependenciesList.AddRange(DependenciesArray)
 
 
-                PathWayList = getChapter(TempArray, "Estimated disappearance times:", 2)
+                disappearanceTimes = getChapter(resultLines, "Estimated disappearance times:", 2)
                 CmpName = ""
-                Dim LastDT50$ = ""
+                Dim modelName$ = ""
                 Dim TempCmp As KinGUIICompartment
                 Dim LastCmp As New KinGUIICompartment
 
-                For Each element In PathWayList
+                For Each element In disappearanceTimes
                     'it's an item from DTxx
                     Dim Temp = element.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
                     CmpName = Temp.First
-                    LastDT50 = Temp.Last
+                    modelName = Temp.Last
 
                     Try
                         Dim SourceCompartement = From control As KinGUIIControls.KinGUIICompartment In My.Forms.frmStart.Main.Controls.OfType(Of KinGUIIControls.KinGUIICompartment)() _
@@ -115,11 +115,11 @@ Partial Public Class frmPathWay
                                     ' First throws when no connected compartment has this name,
                                     ' and a bad number makes Double.Parse throw; both only skip
                                     ' this line through the catch below.
-                                    Dim DestinationCompartment = From control As KinGUIIControls.KinGUIICompartment In My.Forms.frmStart.Main.Controls.OfType(Of KinGUIIControls.KinGUIICompartment)() _
+                                    Dim FromCompartment = From control As KinGUIIControls.KinGUIICompartment In My.Forms.frmStart.Main.Controls.OfType(Of KinGUIIControls.KinGUIICompartment)() _
                                     Where control.Connected AndAlso control.CompartmentName = FromCmpName _
                                     Order By control.PathwayPosition Ascending _
                                     Select control
-                                    TempCmp = DestinationCompartment.First
+                                    TempCmp = FromCompartment.First
 
                                     For i = 0 To TempCmp.MetaboliteFFArray.Count - 1
                                         If TempCmp.MetaboliteFFArray(i).MetaboliteName = Dest Then
@@ -142,7 +142,7 @@ Partial Public Class frmPathWay
                                 InitValue = Temp(1)
                                 ' Option Compare Text makes these Select Case matches ignore case;
                                 ' an unknown kinetic or parameter prefix assigns nothing.
-                                Select Case LastDT50
+                                Select Case modelName
                                     Case "SFO"
                                         With LastCmp.Kinetic.SFO
                                             Select Case Source

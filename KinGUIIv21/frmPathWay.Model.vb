@@ -71,9 +71,9 @@ Partial Public Class frmPathWay
         End If
     End Sub
     Private Function saveKinGUIIModel() As String
-        Dim saveKinGUII As New SaveFileDialog
-        Dim saveKinGUII_FileName As String = ""
-        With saveKinGUII
+        Dim saveDialog As New SaveFileDialog
+        Dim fileName As String = ""
+        With saveDialog
             ' Reset comes first because it restores every property to its default. The settings
             ' below must follow it.
             .Reset()
@@ -88,8 +88,8 @@ Partial Public Class frmPathWay
             .DefaultExt = "xml"
             .Filter = "KinGUII model xml files (*.xml)|*.xml"
         End With
-        If saveKinGUII.ShowDialog = DialogResult.OK Then
-            saveKinGUII_FileName = saveKinGUII.FileName
+        If saveDialog.ShowDialog = DialogResult.OK Then
+            fileName = saveDialog.FileName
         Else
             With tsStatusLabel
                 .ForeColor = Color.Black
@@ -103,12 +103,12 @@ Partial Public Class frmPathWay
         ' Save Model as KinGUII XML file
         '
         Try
-            saveKinGUII2XML(Me, saveKinGUII_FileName, MySettings)
+            saveKinGUII2XML(Me, fileName, MySettings)
             With tsStatusLabel
                 .ForeColor = Color.Black
-                .Text = "KinGUII model saved as '" & saveKinGUII_FileName & "'"
+                .Text = "KinGUII model saved as '" & fileName & "'"
             End With
-            Return saveKinGUII_FileName
+            Return fileName
         Catch ex As Exception
             With tsStatusLabel
                 .ForeColor = Color.Red
@@ -118,9 +118,9 @@ Partial Public Class frmPathWay
         End Try
     End Function
     Private Sub loadKinGUIIModel()
-        Dim loadKinGUII As New OpenFileDialog
-        Dim loadKinGUII2 As KinGUIIXMLInfo
-        With loadKinGUII
+        Dim openDialog As New OpenFileDialog
+        Dim loadedModel As KinGUIIXMLInfo
+        With openDialog
             .Reset()
             .AutoUpgradeEnabled = True
             .RestoreDirectory = True
@@ -130,8 +130,8 @@ Partial Public Class frmPathWay
             .DefaultExt = "xml"
             .Filter = "KinGUII xml files (*.xml)|*.xml"
         End With
-        If loadKinGUII.ShowDialog = DialogResult.OK Then
-            KinGUIIModellFileName = loadKinGUII.FileName
+        If openDialog.ShowDialog = DialogResult.OK Then
+            KinGUIIModellFileName = openDialog.FileName
         Else
             With tsStatusLabel
                 .ForeColor = Color.Black
@@ -144,7 +144,7 @@ Partial Public Class frmPathWay
         ' Load Model from KinGUIIAPP file
         '
         Try
-            loadKinGUII2 = loadKinGUIIControlsFromXML(Me, KinGUIIModellFileName)
+            loadedModel = loadKinGUIIControlsFromXML(Me, KinGUIIModellFileName)
             With tsStatusLabel
                 .ForeColor = Color.Black
                 .Text = "Load KinGUII model from '" & KinGUIIModellFileName & "'"
@@ -159,7 +159,7 @@ Partial Public Class frmPathWay
             KinGUIIModellFileName = ""
             Exit Sub
         End Try
-        MySettings = loadKinGUII2.Settings
+        MySettings = loadedModel.Settings
     End Sub
 
     Private Sub resetPathway()

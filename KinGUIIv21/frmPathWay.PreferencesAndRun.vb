@@ -193,14 +193,14 @@ Partial Public Class frmPathWay
         projectSt.ShowDialog()
     End Sub
     Private Sub tsmiRun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiRun.Click
-        Dim TmpScript As String = ""
+        Dim batchFile As String = ""
         Dim BatchContent As New List(Of String)
-        Dim rob As Process
+        Dim rProcess As Process
         Dim RScriptPath As String = ""
 
         ' Both the batch file and the R scripts live in TrialPath, which also becomes the working
         ' directory for Rscript.
-        TmpScript = IO.Path.Combine(MySettings.ProjectSettings.TrialPath, "StartRScript.bat")
+        batchFile = IO.Path.Combine(MySettings.ProjectSettings.TrialPath, "StartRScript.bat")
         RScriptPath = IO.Path.Combine(My.Settings.myRPath, "bin\i386\Rscript.exe")
         Try
             frmViewScript.tsmiSave_Click(Me, Nothing)
@@ -235,8 +235,8 @@ Partial Public Class frmPathWay
             For Each Scr As RScript In frmViewScript.RScripts
                 ' The drive is switched first because "cd" alone does not change the current drive
                 ' in cmd. This requires TrialPath to start with a drive letter.
-                .Add(TmpScript.Substring(0, 1) & ":")
-                .Add("cd " & System.IO.Path.GetDirectoryName(TmpScript))
+                .Add(batchFile.Substring(0, 1) & ":")
+                .Add("cd " & System.IO.Path.GetDirectoryName(batchFile))
                 .Add("""" & RScriptPath & """ """ & Scr.FileName & ".R""")
                 .Add("Pause")
             Next
@@ -245,18 +245,18 @@ Partial Public Class frmPathWay
 
         ' re-write
         Try
-            System.IO.File.WriteAllLines(TmpScript, BatchContent.ToArray)
+            System.IO.File.WriteAllLines(batchFile, BatchContent.ToArray)
         Catch ex As Exception
             MsgBox(ex.Message)
             Exit Sub
         End Try
-        Dim robInfo As New System.Diagnostics.ProcessStartInfo
+        Dim rStartInfo As New System.Diagnostics.ProcessStartInfo
 
         'Runs R-Scripts
-        With robInfo
+        With rStartInfo
 
             .FileName = RScriptPath
-            .WorkingDirectory = IO.Path.GetDirectoryName(TmpScript)
+            .WorkingDirectory = IO.Path.GetDirectoryName(batchFile)
         End With
 
         ' Scripts run one after another, and each WaitForExit blocks the form. A failure to start
@@ -265,13 +265,13 @@ Partial Public Class frmPathWay
             Try
                 ' Stale .kgo and .kgg files are removed before each run, because the results
                 ' viewer lists a script only when both of them exist.
-                If System.IO.File.Exists(System.IO.Path.Combine(robInfo.WorkingDirectory, System.IO.Path.ChangeExtension(Scr.FileName, "kgo"))) Then
-                    System.IO.File.Delete(System.IO.Path.Combine(robInfo.WorkingDirectory, System.IO.Path.ChangeExtension(Scr.FileName, "kgo")))
+                If System.IO.File.Exists(System.IO.Path.Combine(rStartInfo.WorkingDirectory, System.IO.Path.ChangeExtension(Scr.FileName, "kgo"))) Then
+                    System.IO.File.Delete(System.IO.Path.Combine(rStartInfo.WorkingDirectory, System.IO.Path.ChangeExtension(Scr.FileName, "kgo")))
                     tsStatusLabel.Text = "Old result file deleted : " & System.IO.Path.ChangeExtension(Scr.FileName, "kgo")
 
                 End If
-                If System.IO.File.Exists(System.IO.Path.Combine(robInfo.WorkingDirectory, System.IO.Path.ChangeExtension(Scr.FileName, "kgg"))) Then
-                    System.IO.File.Delete(System.IO.Path.Combine(robInfo.WorkingDirectory, System.IO.Path.ChangeExtension(Scr.FileName, "kgg")))
+                If System.IO.File.Exists(System.IO.Path.Combine(rStartInfo.WorkingDirectory, System.IO.Path.ChangeExtension(Scr.FileName, "kgg"))) Then
+                    System.IO.File.Delete(System.IO.Path.Combine(rStartInfo.WorkingDirectory, System.IO.Path.ChangeExtension(Scr.FileName, "kgg")))
                     tsStatusLabel.Text = "Old result file deleted : " & System.IO.Path.ChangeExtension(Scr.FileName, "kgg")
                 End If
             Catch ex As Exception
@@ -279,15 +279,15 @@ Partial Public Class frmPathWay
                     Exit Sub
                 End If
             End Try
-            rob = New Process
+            rProcess = New Process
             Try
-                With rob
+                With rProcess
 
-                    ' robInfo is shared across iterations, so only Arguments changes per script.
+                    ' rStartInfo is shared across iterations, so only Arguments changes per script.
                     ' The name is quoted for spaces, and ".R" is appended because FileName carries
                     ' no extension.
-                    robInfo.Arguments = """" & Scr.FileName & ".R"""
-                    .StartInfo = robInfo
+                    rStartInfo.Arguments = """" & Scr.FileName & ".R"""
+                    .StartInfo = rStartInfo
                     .Start()
                     .WaitForExit()
                     .Dispose()
@@ -301,17 +301,17 @@ Partial Public Class frmPathWay
 
     End Sub
     Private Sub tsmiResults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiResults.Click
-        Dim Vistat As String = ""
+        Dim viewerPath As String = ""
         Dim scriptList As New List(Of String)
         Dim myTask As New Process
         Dim RScript As String = ""
         Dim taskInfo As New ProcessStartInfo
         Try
             ' The viewer is expected next to this application's executable.
-            Vistat = IO.Path.Combine(My.Application.Info.DirectoryPath, "KinGUIIResultViewer.exe")
+            viewerPath = IO.Path.Combine(My.Application.Info.DirectoryPath, "KinGUIIResultViewer.exe")
         Catch ex As Exception
         End Try
-        If Vistat = "" OrElse Not IO.File.Exists(Vistat) Then
+        If viewerPath = "" OrElse Not IO.File.Exists(viewerPath) Then
             MsgBox("No Viewer installed", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
@@ -340,7 +340,7 @@ Partial Public Class frmPathWay
             Exit Sub
         End Try
         With taskInfo
-            .FileName = Vistat
+            .FileName = viewerPath
             ' The viewer is started without waiting, so this form stays usable while it runs.
             .UseShellExecute = False
         End With

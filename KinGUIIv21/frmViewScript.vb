@@ -66,12 +66,12 @@ Public Class frmViewScript
         Dim RelevantKinGUIICompartment As KinGUIICompartment '! Holds the starting KinGUIICompartment
         Dim RelevantKinGUIICompartments As IEnumerable(Of KinGUIICompartment) '! Just a temporary var
         Dim TimeFinal As String = ""
-        Dim DatasetConstaints As New List(Of String)
-        Dim FirstSFOindex As Integer = 0 '     Index of first SFO
+        Dim scriptHeader As New List(Of String)
+        Dim logHandlerIndex As Integer = 0 '     Index of the logging line
 
         Dim RScripts As New List(Of RScript) '          Holds all R Scripts
         Dim TrialLine As String
-        Dim tempStr As String = "" '                     temp. str. holder
+        Dim listLine As String = "" '                     the "name = list(" line
 
         Try
             ' An empty path is written back to the settings as "*", which never names an existing
@@ -137,7 +137,7 @@ Public Class frmViewScript
                 End If
             End With
             '- Commen line of R-script
-            With DatasetConstaints
+            With scriptHeader
                 .Add("# Trial           : " & frmStart.Main.MySettings.ProjectSettings.TrialName)
                 .Add("# Target path     : " & frmStart.Main.MySettings.ProjectSettings.TrialPath)
                 .Add("# Created         : on " & Format(Now, "dd MMM yyyy"))
@@ -166,7 +166,7 @@ Public Class frmViewScript
                 .Add("basicConfig(level='FINEST')")
                 ' Index just after the basicConfig line. The log handler goes here once the file
                 ' name is final, so nothing may be inserted before this index until then.
-                FirstSFOindex = DatasetConstaints.Count 'Point of insertion of the logging line, don't remove
+                logHandlerIndex = scriptHeader.Count 'Point of insertion of the logging line, don't remove
                 .Add("")
                 .Add("")
                 .Add("#")
@@ -185,16 +185,16 @@ Public Class frmViewScript
             '- Create all scripts
             RScripts.Clear()
             ' The compartment name is right-aligned in 10 characters; longer names are not cut.
-            tempStr = " " & RelevantKinGUIICompartment.CompartmentName.PadLeft(10) & " = list("
+            listLine = " " & RelevantKinGUIICompartment.CompartmentName.PadLeft(10) & " = list("
             With RelevantKinGUIICompartment.Kinetic
                 If .SFO.Used Then
                     ' Two trailing spaces pad "SFO" to the five-character width of the other model
                     ' names; the split in init drops the empty tokens.
                     RScripts.Add(New RScript("SFO  " & RelevantKinGUIICompartment.CompartmentName))
-                    RScripts.Last.Lines.AddRange(DatasetConstaints) 'Add init code parent
+                    RScripts.Last.Lines.AddRange(scriptHeader) 'Add init code parent
                     With RScripts.Last.Lines 'Add parent script
                         .Add(TrialLine)
-                        .Add(tempStr)
+                        .Add(listLine)
                         .Add("       type = ""SFO"",")
                         For Each line As String In RelevantKinGUIICompartment.Kinetic.SFO.ScriptOut
                             .Add("      " & line)
@@ -203,10 +203,10 @@ Public Class frmViewScript
                 End If
                 If .DFOP.Used Then
                     RScripts.Add(New RScript("DFOP " & RelevantKinGUIICompartment.CompartmentName))
-                    RScripts.Last.Lines.AddRange(DatasetConstaints) 'Add init code parent
+                    RScripts.Last.Lines.AddRange(scriptHeader) 'Add init code parent
                     With RScripts.Last.Lines 'Add parent script
                         .Add(TrialLine)
-                        .Add(tempStr)
+                        .Add(listLine)
                         .Add("       type = ""DFOP"",")
                         For Each line As String In RelevantKinGUIICompartment.Kinetic.DFOP.ScriptOut
                             .Add("      " & line)
@@ -215,10 +215,10 @@ Public Class frmViewScript
                 End If
                 If .HS.Used Then
                     RScripts.Add(New RScript("HS   " & RelevantKinGUIICompartment.CompartmentName))
-                    RScripts.Last.Lines.AddRange(DatasetConstaints) 'Add init code parent
+                    RScripts.Last.Lines.AddRange(scriptHeader) 'Add init code parent
                     With RScripts.Last.Lines 'Add parent script
                         .Add(TrialLine)
-                        .Add(tempStr)
+                        .Add(listLine)
                         .Add("       type = ""HS"",")
                         For Each line As String In RelevantKinGUIICompartment.Kinetic.HS.ScriptOut
                             .Add("      " & line)
@@ -227,10 +227,10 @@ Public Class frmViewScript
                 End If
                 If .FOMC.Used Then
                     RScripts.Add(New RScript("FOMC " & RelevantKinGUIICompartment.CompartmentName))
-                    RScripts.Last.Lines.AddRange(DatasetConstaints) 'Add init code parent
+                    RScripts.Last.Lines.AddRange(scriptHeader) 'Add init code parent
                     With RScripts.Last.Lines 'Add parent script
                         .Add(TrialLine)
-                        .Add(tempStr)
+                        .Add(listLine)
                         .Add("       type = ""FOMC"",")
                         For Each line As String In RelevantKinGUIICompartment.Kinetic.FOMC.ScriptOut
                             .Add("      " & line)
@@ -248,10 +248,10 @@ Public Class frmViewScript
                         ' Inserting reversed lines at one index keeps their order, and the residue
                         ' data inserted next lands before them: list(, residue data, compartment
                         ' settings, type, kinetic.
-                        RScript.Lines.Insert(2 + DatasetConstaints.Count, "       " & line)
+                        RScript.Lines.Insert(2 + scriptHeader.Count, "       " & line)
                     Next
                     For Each line As String In .CompartmentResidueData.ScriptOut.Reverse
-                        RScript.Lines.Insert(2 + DatasetConstaints.Count, "    " & line)
+                        RScript.Lines.Insert(2 + scriptHeader.Count, "    " & line)
                     Next
                     ' Replace changes every ")," in the last line; this closes the parent's list(.
                     RScript.Lines.Item(RScript.Lines.Count - 1) = RScript.Lines.Last.Replace("),", ")),") 'Last line finisher
@@ -268,8 +268,8 @@ Public Class frmViewScript
                 End If
                 ' Every metabolite block is appended to every parent script, in pathway order.
                 For Each RScript As RScript In RScripts
-                    tempStr = " " & control.CompartmentName.PadLeft(10) & " = list("
-                    RScript.Lines.Add(tempStr)
+                    listLine = " " & control.CompartmentName.PadLeft(10) & " = list("
+                    RScript.Lines.Add(listLine)
                     For Each line As String In control.CompartmentResidueData.ScriptOut
                         RScript.Lines.Add("    " & line)
                     Next
@@ -398,10 +398,10 @@ Public Class frmViewScript
                         .Add("# End of R-script")
                         .Add("#")
                         .Add("")
-                        ' This insert must come before the one at index 1. FirstSFOindex was
+                        ' This insert must come before the one at index 1. logHandlerIndex was
                         ' counted on the unshifted list, so inserting at 1 first would put the
                         ' handler in front of basicConfig.
-                        .Insert(FirstSFOindex, "addHandler(writeToFile, file=""" & Path.GetFileNameWithoutExtension(RScript.FileName) & ".log"", level='DEBUG')") 'Add logging
+                        .Insert(logHandlerIndex, "addHandler(writeToFile, file=""" & Path.GetFileNameWithoutExtension(RScript.FileName) & ".log"", level='DEBUG')") 'Add logging
                         .Insert(1, "# File name       : " & RScript.FileName & ".r")
                     End With
                 End With
@@ -481,8 +481,8 @@ Public Class frmViewScript
 
     '! Write a batch to start all R-scipts
     Public Sub tsmiSaveBatchFile_Click(sender As Object, e As EventArgs) Handles tsmiSaveBatchFile.Click
-        Dim StartRpath As New List(Of String)
-        Dim RFileName As String = ""
+        Dim batchLines As New List(Of String)
+        Dim rscriptFile As String = ""
         Try
             ' Passes Nothing as event args. An exception from saving stops here, before any batch
             ' is written.
@@ -495,33 +495,33 @@ Public Class frmViewScript
         '- Find 'RSCRIPT'
         If BatchFilename = "" Then BatchFilename = Path.Combine(frmStart.Main.MySettings.ProjectSettings.TrialPath, "StartRScript.bat")
         ' The 32-bit Rscript under the configured R path.
-        RFileName = Path.Combine(My.Settings.myRPath, "bin\i386\Rscript.exe")
+        rscriptFile = Path.Combine(My.Settings.myRPath, "bin\i386\Rscript.exe")
         ' A batch with a custom name is always appended to. The default StartRScript.bat is
         ' appended to only on machines whose name starts with "LABPC" and after a Yes; otherwise
         ' it is overwritten.
         If File.Exists(BatchFilename) AndAlso Not BatchFilename.EndsWith("StartRScript.bat") Then
-            StartRpath.AddRange(File.ReadAllLines(BatchFilename))
+            batchLines.AddRange(File.ReadAllLines(BatchFilename))
         ElseIf File.Exists(BatchFilename) AndAlso Environment.MachineName.ToUpper.StartsWith("LABPC") Then
             If MsgBox("Append jobs to existing batch ?" & ControlChars.CrLf & Join(File.ReadAllLines(BatchFilename), ControlChars.CrLf), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                StartRpath.AddRange(File.ReadAllLines(BatchFilename))
+                batchLines.AddRange(File.ReadAllLines(BatchFilename))
                 ' The last line of the existing batch is dropped before the new jobs are appended.
-                StartRpath.RemoveAt(StartRpath.Count - 1)
+                batchLines.RemoveAt(batchLines.Count - 1)
             End If
         End If
         '- Write batch
         For Each RScript As RScript In RScripts
-            With StartRpath
+            With batchLines
                 ' Switches to the batch file's drive, so BatchFilename must start with a drive
                 ' letter.
                 .Add(BatchFilename.Substring(0, 1) & ":")
                 .Add("cd " & System.IO.Path.GetDirectoryName(BatchFilename))
                 ' Script names are relative to the batch folder, so that folder must be the trial
                 ' path where the scripts were written.
-                .Add(RFileName & " """ & RScript.FileName & ".R""")
+                .Add(rscriptFile & " """ & RScript.FileName & ".R""")
             End With
         Next
         Try
-            File.WriteAllLines(BatchFilename, StartRpath.ToArray)
+            File.WriteAllLines(BatchFilename, batchLines.ToArray)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly)
         End Try

@@ -117,8 +117,8 @@ Public Class KineticParameter
     ''' </summary>
     Public Function createScript(ByVal ParameterName As String, ByVal Offset As Integer) As List(Of String)
         Dim outStr As New List(Of String)
-        Dim tstr As String = ""
-        Dim Fixed_String As String = ""
+        Dim head As String = ""
+        Dim line As String = ""
 
         ' The name is stored only while the placeholder is still in place. The lines below always
         ' use the argument.
@@ -126,26 +126,25 @@ Public Class KineticParameter
         If Offset < ParameterName.Length + 2 Then Offset = ParameterName.Length + 2
 
 
-        tstr = ParameterName & " ="
-        tstr = tstr.PadLeft(Offset)
-        tstr = tstr & " list("
+        head = ParameterName & " ="
+        head = head.PadLeft(Offset)
+        head = head & " list("
         ' From here Offset is the column where "ini" starts, 13 in the example.
-        Offset = tstr.Length
+        Offset = head.Length
 
-        outStr.Add(tstr & "ini   = " & m_InitialValue.ToString & ",")
-        Offset = tstr.Length
+        outStr.Add(head & "ini   = " & m_InitialValue.ToString & ",")
         If Fixed Then
-            Fixed_String = "fixed = 1,"
+            line = "fixed = 1,"
         Else
-            Fixed_String = "fixed = 0,"
+            line = "fixed = 0,"
         End If
-        outStr.Add(Fixed_String.PadLeft(Offset + Fixed_String.Length))
+        outStr.Add(line.PadLeft(Offset + line.Length))
 
-        Fixed_String = "lower = " & LowerBound.ToString & ","
-        outStr.Add(Fixed_String.PadLeft(Offset + Fixed_String.Length))
+        line = "lower = " & LowerBound.ToString & ","
+        outStr.Add(line.PadLeft(Offset + line.Length))
 
-        Fixed_String = "upper = " & UpperBound.ToString & "),"
-        outStr.Add(Fixed_String.PadLeft(Offset + Fixed_String.Length))
+        line = "upper = " & UpperBound.ToString & "),"
+        outStr.Add(line.PadLeft(Offset + line.Length))
         Return outStr
     End Function
     Private m_ScriptOut() As String

@@ -52,29 +52,29 @@ Public Class CompartmentResidueData
     Public Sub add(ByVal TimePoint As Decimal, ByVal _
 ResidueData As String, _
 ByVal Weight As String)
-        Dim RData As New List(Of Decimal)
-        Dim Rresidue As New List(Of String)
+        Dim times As New List(Of Decimal)
+        Dim residues As New List(Of String)
         Dim myweights As New List(Of String)
 
         If Not Me.ResidueData.Length = 0 Then
-            RData.AddRange(TimePoints)
-            Rresidue.AddRange(Me.ResidueData)
+            times.AddRange(TimePoints)
+            residues.AddRange(Me.ResidueData)
             myweights.AddRange(Weights)
         End If
 
-        RData.Add(TimePoint)
+        times.Add(TimePoint)
 
         Try
             ' "nan" and "na" in any case are stored as R's NA.
             If ResidueData.ToLower = "nan" Then
-                Rresidue.Add("NA")
+                residues.Add("NA")
             ElseIf ResidueData.ToLower = "na" Then
-                Rresidue.Add("NA")
+                residues.Add("NA")
             Else
                 ' The parsed value is discarded; parsing only validates, and the original text is
                 ' stored.
                 Decimal.Parse(ResidueData)
-                Rresidue.Add(ResidueData)
+                residues.Add(ResidueData)
             End If
 
             If Weight.ToLower = "nan" Then
@@ -86,8 +86,8 @@ ByVal Weight As String)
                 myweights.Add(Weight)
             End If
             Weights = myweights.ToArray
-            TimePoints = RData.ToArray
-            Me.ResidueData = Rresidue.ToArray
+            TimePoints = times.ToArray
+            Me.ResidueData = residues.ToArray
         Catch ex As Exception
             MsgBox("Can't parse '" & ResidueData & "'" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -166,7 +166,7 @@ ByVal Weight As String)
             Dim colsep As Integer = 6
 
             Dim PointsLine As String = ""
-            Dim reslidueDataLine As String = ""
+            Dim residueDataLine As String = ""
             Dim weightLine As String = ""
             Dim maxlen As Integer = 0
 
@@ -211,7 +211,7 @@ ByVal Weight As String)
                 ScriptOut_lst.Add(Me.ResidueData(sampl).PadLeft(maxlen))
             Next
 
-            reslidueDataLine = "residue = c(" & Join(ScriptOut_lst.ToArray, ", ") & "),"
+            residueDataLine = "residue = c(" & Join(ScriptOut_lst.ToArray, ", ") & "),"
 
             ScriptOut_lst.Clear()
             For sampl = 0 To Weights.Length - 1
@@ -222,7 +222,7 @@ ByVal Weight As String)
 
             ScriptOut_lst.Clear()
             ScriptOut_lst.Add(PointsLine)
-            ScriptOut_lst.Add(reslidueDataLine)
+            ScriptOut_lst.Add(residueDataLine)
             ScriptOut_lst.Add(weightLine)
 
             Return ScriptOut_lst.ToArray
