@@ -274,7 +274,7 @@ Partial Public Class frmKinGUIIResultViewer
     End Sub
 
 
-    Private Sub tmcbxShowCompounds_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tscbxShowCompounds.SelectedIndexChanged
+    Private Sub tscbxShowCompounds_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tscbxShowCompounds.SelectedIndexChanged
         Try
             Dim myString(-1) As String
             ' All fit curves are hidden first. Residue curves are only hidden inside the loop for

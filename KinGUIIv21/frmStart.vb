@@ -4,7 +4,7 @@ Public Class frmStart
 
     Public Main As frmPathWay
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
+    Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
         If Main IsNot Nothing Then
             Main.Hide()
             Main.Dispose()
